@@ -1,0 +1,15 @@
+Namespace Commands
+  ''' <summary>
+  ''' The three-argument form lets a batch raise list-change notifications only at its ends.
+  ''' </summary>
+  Public Class AddFile
+    Inherits AddImageSourceBase(Of FileImageSource)
+
+    Public Sub New(ByVal source As FileImageSource)
+      MyBase.New(source)
+    End Sub
+    Public Sub New(ByVal source As FileImageSource, ByVal raiseListChangedOnExecute As Boolean, ByVal raiseListChangedOnUndo As Boolean)
+      MyBase.New(source, raiseListChangedOnExecute, raiseListChangedOnUndo)
+    End Sub
+  End Class
+End Namespace

@@ -1,0 +1,30 @@
+Namespace Commands
+  Public Class AddFiles
+    Inherits ChainedCommand
+
+    ''' <summary>
+    ''' Names that are not images get no subcommand. An empty array gives an empty chain.
+    ''' </summary>
+    Public Sub New(ByVal fileNames() As String)
+      MyBase.New("Einzelbilder hinzufügen")
+      If fileNames Is Nothing Then
+        Throw New ArgumentNullException("fileNames")
+      End If
+      Dim lastIdx As Integer = fileNames.Length - 1
+      Dim currentIdx As Integer = 0
+      ' Only the entry at the last array index notifies on execute, and only the one at index 0
+      ' notifies on undo, which runs last because undo is reversed. With three images, entry 0
+      ' gets (False, True) and entry 2 gets (True, False).
+      For Each fileName As String In fileNames
+        If ImageSourceBase.IsImage(fileName) Then
+          Subcommands.Add(New AddFile( _
+              New FileImageSource(fileName), _
+              currentIdx = lastIdx, _
+              currentIdx = 0 _
+              ))
+        End If
+        currentIdx += 1
+      Next
+    End Sub
+  End Class
+End Namespace
