@@ -497,6 +497,32 @@ Public Class ImageCutter
 
     ''' --------------------------------------------------------------------------------------------------------------------
     ''' <summary>
+    ''' Berechnet die Greif-Handles an den Ecken und Seitenmitten des Fokus-Rechtecks.
+    ''' </summary>
+    ''' <remarks>
+    ''' Jedes Handle ist HandleSize groß und mittig auf seinen Punkt gesetzt.
+    ''' </remarks>
+    Private Sub ComputeGrabHandles()
+        Dim half As Integer = HandleSize \ 2
+        Dim left As Integer = focusRectangle.Left - half
+        Dim right As Integer = focusRectangle.Right - half
+        Dim top As Integer = focusRectangle.Top - half
+        Dim bottom As Integer = focusRectangle.Bottom - half
+        Dim middleX As Integer = focusRectangle.Left + focusRectangle.Width \ 2 - half
+        Dim middleY As Integer = focusRectangle.Top + focusRectangle.Height \ 2 - half
+
+        grabHandles(GrabHandle.LeftMiddle) = New Rectangle(left, middleY, HandleSize, HandleSize)
+        grabHandles(GrabHandle.RightMiddle) = New Rectangle(right, middleY, HandleSize, HandleSize)
+        grabHandles(GrabHandle.TopMiddle) = New Rectangle(middleX, top, HandleSize, HandleSize)
+        grabHandles(GrabHandle.BottomMiddle) = New Rectangle(middleX, bottom, HandleSize, HandleSize)
+        grabHandles(GrabHandle.LeftTop) = New Rectangle(left, top, HandleSize, HandleSize)
+        grabHandles(GrabHandle.RightTop) = New Rectangle(right, top, HandleSize, HandleSize)
+        grabHandles(GrabHandle.LeftBottom) = New Rectangle(left, bottom, HandleSize, HandleSize)
+        grabHandles(GrabHandle.RightBottom) = New Rectangle(right, bottom, HandleSize, HandleSize)
+    End Sub
+
+    ''' --------------------------------------------------------------------------------------------------------------------
+    ''' <summary>
     ''' Setzt den angezeigten Mauszeiger, je nach Position für eigene Botschaften
     ''' </summary>
     ''' <param name="e">Wird verwendet, um die Cursorposition an HitTest zu übergeben</param>
@@ -862,6 +888,49 @@ Public Class ImageCutter
         End If
 
         ' Kein Escape Key - nichts zutun!
+    End Sub
+
+    ''' --------------------------------------------------------------------------------------------------------------------
+    ''' <summary>
+    ''' Beginnt mit der linken Maustaste das Ziehen eines Greif-Handles oder des ganzen Fokus-Rechtecks.
+    ''' </summary>
+    ''' <param name="sender">Quell-Argument</param>
+    ''' <param name="e">Event-Argument</param>
+    ''' <remarks>
+    ''' Die Handles werden vor dem Rahmen geprüft, in der Reihenfolge von SetCursor. Ein Klick außerhalb des Rahmens
+    ''' beginnt nichts.
+    ''' </remarks>
+    Private Sub ImageCutter_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        If e.Button <> MouseButtons.Left OrElse previewImage Is Nothing Then
+            Return
+        End If
+
+        draggingFocusRectangle = False
+        For Each handle As GrabHandle In New GrabHandle() {GrabHandle.LeftTop, GrabHandle.RightBottom, _
+                GrabHandle.LeftBottom, GrabHandle.RightTop, GrabHandle.TopMiddle, GrabHandle.BottomMiddle, _
+                GrabHandle.LeftMiddle, GrabHandle.RightMiddle}
+            If HitTest(e, handle) Then
+                draggedHandle = handle
+                dragging = True
+                Exit For
+            End If
+        Next
+        If Not dragging AndAlso HitTest(e, focusRectangle) Then
+            draggingFocusRectangle = True
+            dragging = True
+        End If
+        If Not dragging Then
+            Return
+        End If
+
+        ' Startwerte merken, damit MouseMove absolut rechnen und Escape die alten Werte zurückholen kann.
+        dragStart = e.Location
+        dragStartFocusRectangle = focusRectangle
+        dragStartClipping = myImage.Clipping.Clone
+        Focus()
+
+        ' Escape gehört jetzt dem Abbruch des Ziehens.
+        OnBeginIgnoreEscapeKey()
     End Sub
 
     ''' --------------------------------------------------------------------------------------------------------------------
