@@ -98,9 +98,13 @@ Public Class ControlsTests
             Dim edited As ImageInfo = Nothing
             Using timer As Windows.Forms.Timer = WhenShown(Of ImageEditorDialog)( _
                 Sub(dialog)
+                    ' The editor renders its preview once the dialog's message loop is idle.
+                    Application.RaiseIdle(EventArgs.Empty)
                     edited = dialog.Image
                     dialog.CImageEditor.CTurnRight.PerformClick()
                     dialog.CImageEditor.CBrightness.Value = 30
+                    ' Lets the preview refresh that the changes scheduled run before the dialog closes.
+                    Pump(300)
                     dialog.COK.PerformClick()
                 End Sub)
                 control.CEdit.PerformClick()

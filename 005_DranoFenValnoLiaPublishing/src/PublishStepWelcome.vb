@@ -82,7 +82,9 @@ Public Class PublishStepWelcome
     End Function
 
     Private Sub PublishStepWelcome_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        CPublishers.DataSource = PublisherDirectory.Instance.Items
+        ' An array, because Mono's binding takes the item type of any other list from its first
+        ' item and then cannot read FriendlyName from the other factory classes.
+        CPublishers.DataSource = PublisherDirectory.Instance.Items.ToArray()
         CPublishers.DisplayMember = "FriendlyName"
         ' Selection changes raise SelectedValueChanged, which fills the description and sets
         ' CanGoForward.

@@ -1,0 +1,117 @@
+Imports System.IO
+Imports DranoFen.ValnoLia.ObjectModel
+Imports DranoFen.ValnoLia.ObjectModel.Commands
+Imports DranoFen.ValnoLia.Publishing
+Imports Xunit
+
+Public Class PublishingTests
+
+    ''' <summary>
+    ''' Three images of 400 x 300; the second is not to be published.
+    ''' </summary>
+    Private Shared Function NewProject(ByVal folder As String) As Project
+        Dim project As New Project
+        Dim commands As New CommandHistory(project)
+        commands.Execute(New AddFiles(MakeImages(folder, "bild", 3, 400, 300)))
+        project.ImageSources.GetSortedImages(False)(1).Image.Publish = False
+        Return project
+    End Function
+
+    Private Shared Function FillFolder(ByVal target As String, ByVal overwrite As Boolean) As Action(Of PublishStepBase)
+        Return Sub(parametersStep As PublishStepBase)
+                   Dim control As FileSystem.ParametersControl = DirectCast(parametersStep, FileSystem.ParametersControl)
+                   control.CFolder.Text = target
+                   control.CPrefix.Text = "kran"
+                   control.COverwriteExistingFiles.Checked = overwrite
+               End Sub
+    End Function
+
+    <Fact>
+    Public Sub PublishingToAFolderWritesScaledImagesAndStopsOnExistingFiles()
+        Dim folder As String = NewFolder()
+        Dim project As Project = NewProject(folder)
+        project.Limits.MaxPublishedWidth = 100
+        project.Limits.MaxPublishedHeight = 100
+        project.Limits.MaxPublishedSizeInKB = 5
+        Dim target As String = Path.Combine(folder, "ziel")
+        Dim first As Wizard = New Wizard(FileSystem.PublisherFactory.FactoryId, FillFolder(target, False)).Run(project)
+        Assert.True(first.Form.WasPublishingSuccessfullyFinished)
+        Assert.Equal(New String() {"kran1.jpg", "kran2.jpg"}, Directory.GetFiles(target).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f).ToArray)
+        For Each fileName As String In Directory.GetFiles(target)
+            Assert.True(New FileInfo(fileName).Length <= 5 * 1024)
+            Using picture As New Bitmap(fileName)
+                Assert.Equal(New Size(100, 75), picture.Size)
+            End Using
+        Next
+        Assert.Equal(target, DirectCast(first.Form.PublishingParameters, FileSystem.Parameters).TargetFolderName)
+
+        Dim kept As String = Path.Combine(target, "kran1.jpg")
+        File.WriteAllText(kept, "alt")
+        Dim second As Wizard = New Wizard(FileSystem.PublisherFactory.FactoryId, FillFolder(target, False)).Run(project)
+        Assert.False(second.Form.WasPublishingSuccessfullyFinished)
+        Assert.Equal("alt", File.ReadAllText(kept))
+
+        Dim third As Wizard = New Wizard(FileSystem.PublisherFactory.FactoryId, FillFolder(target, True)).Run(project)
+        Assert.True(third.Form.WasPublishingSuccessfullyFinished)
+        Assert.NotEqual(3L, New FileInfo(kept).Length)
+    End Sub
+
+    <Fact>
+    Public Sub PublishingAnHtmlGalleryWritesLinkedPagesWithTheTexts()
+        Dim folder As String = NewFolder()
+        Dim project As Project = NewProject(folder)
+        project.Title = "Kran & Bagger"
+        project.Description = "Zwei <Modelle>"
+        Dim images() As SortedImageInfo = project.ImageSources.GetSortedImages(True)
+        images(0).Image.Title = "Der Kran"
+        images(0).Image.Description = "Zeile 1" & vbCrLf & "Zeile 2"
+        images(1).Image.Title = "Der Bagger"
+        Dim target As String = Path.Combine(folder, "galerie")
+
+        Dim run As Wizard = New Wizard(HtmlGallery.PublisherFactory.FactoryId, _
+            Sub(parametersStep As PublishStepBase)
+                Dim control As HtmlGallery.ParametersControl = DirectCast(parametersStep, HtmlGallery.ParametersControl)
+                control.CImagesSubfolderName.Text = "bilder"
+                control.CAutoPlaySeconds.IntegerValue = 7
+                control.CLayout.SelectedIndex = HtmlGallery.HtmlLayout.TextLeftImageRight
+                ' The folder comes last: its change validates the step, which hands all texts to the parameters.
+                control.CFolder.Text = target
+            End Sub).Run(project)
+
+        Assert.True(run.Form.WasPublishingSuccessfullyFinished)
+        Assert.True(File.Exists(Path.Combine(target, "style.css")))
+        Assert.True(File.Exists(Path.Combine(target, "bilder", "pic1.jpg")))
+        Assert.True(File.Exists(Path.Combine(target, "bilder", "pic2.jpg")))
+        Assert.False(File.Exists(Path.Combine(target, "page3.html")))
+
+        Dim index As String = File.ReadAllText(Path.Combine(target, "index.html"))
+        Assert.Contains("Kran &amp; Bagger", index)
+        Assert.Contains("Zwei &lt;Modelle&gt;", index)
+        Assert.Contains("<a href=""page1.html"">Der Kran</a>", index)
+        Assert.Contains("<a href=""page2.html"">Der Bagger</a>", index)
+        Assert.Contains("href=""style.css""", index)
+
+        Dim page1 As String = File.ReadAllText(Path.Combine(target, "page1.html"))
+        Assert.Contains("<h1>Der Kran</h1>", page1)
+        Assert.Contains("Zeile 1<br />", page1)
+        Assert.Contains("src=""bilder/pic1.jpg""", page1)
+        Assert.Contains("href=""page2.html""", page1)
+        Assert.Contains("href=""index.html""", page1)
+        Assert.Contains("content=""7; url=page2.html""", page1)
+        Assert.DoesNotContain("Zurück", page1)
+        Assert.True(page1.IndexOf("Zeile 1") < page1.IndexOf("pic1.jpg"))
+
+        Dim page2 As String = File.ReadAllText(Path.Combine(target, "page2.html"))
+        Assert.Contains("href=""page1.html""", page2)
+        Assert.DoesNotContain("Weiter", page2)
+        Assert.DoesNotContain("refresh", page2)
+
+        ' A second run without overwriting stops before it writes anything.
+        File.Delete(Path.Combine(target, "bilder", "pic2.jpg"))
+        Dim again As Wizard = New Wizard(HtmlGallery.PublisherFactory.FactoryId, _
+            Sub(parametersStep As PublishStepBase) DirectCast(parametersStep, HtmlGallery.ParametersControl).CFolder.Text = target).Run(project)
+        Assert.False(again.Form.WasPublishingSuccessfullyFinished)
+        Assert.False(File.Exists(Path.Combine(target, "bilder", "pic2.jpg")))
+    End Sub
+
+End Class
