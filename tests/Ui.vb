@@ -37,6 +37,35 @@ Public Module Ui
         Return New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)
     End Function
 
+    ''' <summary>
+    ''' Closes the message box on top, as No or Cancel would, and records its caption.
+    ''' </summary>
+    Public Function CloseMessageBox(ByVal record As List(Of String)) As Boolean
+        For Each open As Form In Application.OpenForms.Cast(Of Form).ToList
+            ' Mono's message box is a modal form of the Windows Forms library itself.
+            If open.Modal AndAlso open.Visible AndAlso open.GetType.Assembly Is GetType(Form).Assembly Then
+                record.Add(open.Text)
+                open.Close()
+                Return True
+            End If
+        Next
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Runs an action and closes every message box it shows; returns their captions.
+    ''' </summary>
+    Public Function ClosingMessageBoxes(ByVal action As Action) As List(Of String)
+        Dim captions As New List(Of String)
+        Using timer As New Windows.Forms.Timer
+            timer.Interval = 50
+            AddHandler timer.Tick, Sub() CloseMessageBox(captions)
+            timer.Start()
+            action()
+        End Using
+        Return captions
+    End Function
+
     Public Iterator Function FindAll(Of T As Control)(ByVal parent As Control) As IEnumerable(Of T)
         For Each child As Control In parent.Controls
             If TypeOf child Is T Then

@@ -2,12 +2,11 @@ Imports DranoFen.ValnoLia.Publishing
 
 ''' <summary>
 ''' Goes through the publish wizard as a user would: picks a publisher, lets the test fill the
-''' parameters step, goes forward and finishes. Message boxes are closed (answered with No) and
-''' their captions recorded.
+''' parameters step, goes forward and finishes. Message boxes are answered with No.
 ''' </summary>
 Public Class Wizard
 
-    Public ReadOnly Form As New PublishForm
+    Public Form As PublishForm
     Public ReadOnly Messages As New List(Of String)
     Private ReadOnly myFactoryId As Guid
     Private ReadOnly myFill As Action(Of PublishStepBase)
@@ -21,32 +20,26 @@ Public Class Wizard
     ''' <summary>
     ''' Starts the wizard on the project and returns once it is closed.
     ''' </summary>
-    Public Function Run(ByVal project As ObjectModel.Project, Optional ByVal parent As IWin32Window = Nothing) As Wizard
+    Public Function Run(ByVal project As ObjectModel.Project) As Wizard
+        Return Drive(Sub() Call New PublishForm().StartWizard(project, Nothing))
+    End Function
+
+    ''' <summary>
+    ''' Runs an action that opens the wizard and drives the wizard until it is closed.
+    ''' </summary>
+    Public Function Drive(ByVal open As Action) As Wizard
         Using timer As New Windows.Forms.Timer
             timer.Interval = 50
             AddHandler timer.Tick, Sub() Tick(timer)
             timer.Start()
-            Form.StartWizard(project, parent)
+            open()
         End Using
         Return Me
     End Function
 
-    ''' <summary>
-    ''' Also used while a dialog of the program is open: closes the message boxes on top of it.
-    ''' </summary>
-    Public Shared Function CloseMessageBoxes(ByVal keep As Form, ByVal record As List(Of String)) As Boolean
-        For Each open As Form In Application.OpenForms.Cast(Of Form).ToList
-            If open IsNot keep AndAlso open.Modal AndAlso open.Visible AndAlso open.GetType.Assembly Is GetType(Form).Assembly Then
-                record.Add(open.Text)
-                open.Close()
-                Return True
-            End If
-        Next
-        Return False
-    End Function
-
     Private Sub Tick(ByVal timer As Windows.Forms.Timer)
-        If CloseMessageBoxes(Form, Messages) OrElse Not Form.Visible Then
+        Form = Application.OpenForms.OfType(Of PublishForm).FirstOrDefault
+        If Form Is Nothing OrElse Not Form.Visible OrElse CloseMessageBox(Messages) Then
             Return
         End If
         Dim current As PublishStepBase = Form.CWizardPanel.Controls.Cast(Of PublishStepBase).FirstOrDefault(Function(s) s.Visible)

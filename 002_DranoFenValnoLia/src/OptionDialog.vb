@@ -17,11 +17,13 @@ Public Class OptionDialog
     End Sub
 
     ''' <summary>
-    ''' Bindings write every edit straight into the settings, so reloading here discards them unless
-    ''' COK_Click already saved them.
+    ''' Bindings write every edit straight into the settings, so reloading here discards them. After
+    ''' OK nothing is reloaded: Mono closes the dialog before COK_Click runs and saves them.
     ''' </summary>
     Private Sub OptionDialog_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         ' ungespeicherte Änderungen verwerfen
-        My.Settings.Reload()
+        If DialogResult <> Windows.Forms.DialogResult.OK Then
+            My.Settings.Reload()
+        End If
     End Sub
 End Class

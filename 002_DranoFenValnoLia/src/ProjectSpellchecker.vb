@@ -73,9 +73,9 @@ Public Class ProjectSpellchecker
 					' This only records the correction; the property changes when the chained
 					' command executes.
 					spellCommand.Subcommands.Add(New ChangePropertyCommand(Of String)(target, propertyName, correctedText))
-				Case ISpellchecker.CheckResult.Accepted
+				Case ISpellchecker.CheckResult.Correct
 					' Nothing to do.
-				Case ISpellchecker.CheckResult.Abort
+				Case ISpellchecker.CheckResult.Aborted
 					' Later calls and both loops see this flag and check nothing more.
 					isAborted = True
 			End Select
