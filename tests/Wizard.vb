@@ -37,27 +37,44 @@ Public Class Wizard
         Return Me
     End Function
 
+    Private myBusy As Boolean
+
+    ''' <summary>
+    ''' Runs a step from the message loop rather than inside the timer's tick, so the timer can still
+    ''' close a message box that the step shows.
+    ''' </summary>
+    Private Sub Act(ByVal action As Action)
+        myBusy = True
+        Form.BeginInvoke(Sub()
+                             Try
+                                 action()
+                             Finally
+                                 myBusy = False
+                             End Try
+                         End Sub)
+    End Sub
+
     Private Sub Tick(ByVal timer As Windows.Forms.Timer)
         Form = Application.OpenForms.OfType(Of PublishForm).FirstOrDefault
-        If Form Is Nothing OrElse Not Form.Visible OrElse CloseMessageBox(Messages) Then
+        If Form Is Nothing OrElse Not Form.Visible OrElse CloseMessageBox(Messages) OrElse myBusy Then
             Return
         End If
         Dim current As PublishStepBase = Form.CWizardPanel.Controls.Cast(Of PublishStepBase).FirstOrDefault(Function(s) s.Visible)
         If TypeOf current Is PublishStepWelcome Then
             DirectCast(current, PublishStepWelcome).CPublishers.SelectedIndex = PublisherDirectory.Instance.IndexOfId(myFactoryId)
-            Form.CForward.PerformClick()
+            Act(AddressOf Form.CForward.PerformClick)
         ElseIf TypeOf current Is PublishStepParameters Then
             If Not myFilled Then
                 myFilled = True
                 myFill(DirectCast(current.Controls(0), PublishStepBase))
             ElseIf Form.CForward.Enabled Then
-                Form.CForward.PerformClick()
+                Act(AddressOf Form.CForward.PerformClick)
             End If
         ElseIf TypeOf current Is PublishStepReady Then
-            Form.CForward.PerformClick()
+            Act(AddressOf Form.CForward.PerformClick)
         ElseIf TypeOf current Is PublishStepPublish AndAlso Form.CFinish.Enabled Then
             timer.Stop()
-            Form.CFinish.PerformClick()
+            Act(AddressOf Form.CFinish.PerformClick)
         End If
     End Sub
 

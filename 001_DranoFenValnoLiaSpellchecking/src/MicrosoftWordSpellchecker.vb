@@ -18,7 +18,7 @@ Public Class MicrosoftWordSpellchecker
         If Not Me.disposedValue Then
             If disposing Then
                 If myDocument IsNot Nothing Then
-                    Marshal.FinalReleaseComObject(myDocument)
+                    If Marshal.IsComObject(myDocument) Then Marshal.FinalReleaseComObject(myDocument)
                     myDocument = Nothing
                 End If
                 If myWord IsNot Nothing Then
@@ -26,7 +26,7 @@ Public Class MicrosoftWordSpellchecker
                     myWord.WindowState = oldWindowState
                     ' Quit(False) closes Word without saving the scratch document.
                     myWord.Quit(False)
-                    Marshal.FinalReleaseComObject(myWord)
+                    If Marshal.IsComObject(myWord) Then Marshal.FinalReleaseComObject(myWord)
                     myWord = Nothing
                 End If
             End If

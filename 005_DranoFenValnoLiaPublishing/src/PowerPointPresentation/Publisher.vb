@@ -173,11 +173,11 @@ Namespace PowerPointPresentation
     Public Sub FinishPublishing(ByVal items As PublishingItemCollection, ByVal wasAborted As Boolean) Implements IPublisher.FinishPublishing
       If myPresentation IsNot Nothing Then
         ' Releases this program's COM references. The presentation is left open in PowerPoint.
-        Runtime.InteropServices.Marshal.FinalReleaseComObject(myPresentation)
+        If Runtime.InteropServices.Marshal.IsComObject(myPresentation) Then Runtime.InteropServices.Marshal.FinalReleaseComObject(myPresentation)
         myPresentation = Nothing
       End If
       If myPublisher IsNot Nothing Then
-        Runtime.InteropServices.Marshal.FinalReleaseComObject(myPublisher)
+        If Runtime.InteropServices.Marshal.IsComObject(myPublisher) Then Runtime.InteropServices.Marshal.FinalReleaseComObject(myPublisher)
         myPublisher = Nothing
       End If
     End Sub

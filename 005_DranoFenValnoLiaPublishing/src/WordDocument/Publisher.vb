@@ -242,7 +242,9 @@ Namespace WordDocument
             If Not myWord Is Nothing Then
                 ' Drops every runtime reference to the Word object. Setting the field to Nothing
                 ' turns a second call into a no-op.
-                System.Runtime.InteropServices.Marshal.FinalReleaseComObject(myWord)
+                If System.Runtime.InteropServices.Marshal.IsComObject(myWord) Then
+                    System.Runtime.InteropServices.Marshal.FinalReleaseComObject(myWord)
+                End If
                 myWord = Nothing
             End If
         End Sub
