@@ -255,7 +255,7 @@ Public Class ParametersControl
         Else
             Dim node As CategoryTreeNode = DirectCast(CCategory.SelectedNode, CategoryTreeNode)
             ' Opens the category page in the default browser through the shell.
-            Process.Start(String.Format("http://www.ftcommunity.de/categories.php?cat_id={0}", node.Category.Id))
+            Process.Start(My.Settings.FTCommunityUrl & String.Format("categories.php?cat_id={0}", node.Category.Id))
         End If
     End Sub
 

@@ -43,7 +43,7 @@ Class WebTalker
     Private myFtpPassword As String
 
     Private Function GetFtpRequest(ByVal uriPostfix As String) As System.Net.FtpWebRequest
-        Dim request As FtpWebRequest = WebRequest.Create("ftp://ftp.ftcommunity.de/" & uriPostfix)
+        Dim request As FtpWebRequest = WebRequest.Create(My.Settings.FTCommunityFtpUrl & uriPostfix)
         request.Credentials = New NetworkCredential(myFtpUserName, myFtpPassword)
         request.KeepAlive = False
 
@@ -58,7 +58,7 @@ Class WebTalker
 
     Public Shared Function GetCategories() As CategoryCollection
 
-        Dim ftcText As String = CreateWebClient().DownloadString("http://www.ftcommunity.de/uploader/kategorien.php")
+        Dim ftcText As String = CreateWebClient().DownloadString(My.Settings.FTCommunityUrl & "uploader/kategorien.php")
         ftcText = ftcText.Replace(ControlChars.CrLf, ControlChars.Cr).Replace(ControlChars.Lf, ControlChars.Cr)
 
         Dim categoryDepths As New List(Of Category)
@@ -114,7 +114,7 @@ Class WebTalker
         Dim response As String
 
         ' Create a new WebRequest object to the mentioned URL.
-        request = HttpWebRequest.Create("http://www.ftcommunity.de/" & scriptName)
+        request = HttpWebRequest.Create(My.Settings.FTCommunityUrl & scriptName)
         request.Method = "POST"
         request.KeepAlive = False
         request.ContentType = "application/x-www-form-urlencoded"

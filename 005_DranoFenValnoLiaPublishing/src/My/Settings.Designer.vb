@@ -41,6 +41,24 @@ Namespace My
                 Me("FTCommunityPassword") = value
             End Set
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://www.ftcommunity.de/")> _
+        Public ReadOnly Property FTCommunityUrl() As String
+            Get
+                Return CType(Me("FTCommunityUrl"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("ftp://ftp.ftcommunity.de/")> _
+        Public ReadOnly Property FTCommunityFtpUrl() As String
+            Get
+                Return CType(Me("FTCommunityFtpUrl"), String)
+            End Get
+        End Property
     End Class
 End Namespace
 
