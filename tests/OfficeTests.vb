@@ -117,4 +117,25 @@ Public Class OfficeTests
             File.ReadAllText(Path.Combine(Path.GetTempPath, "powerpoint-stand-in.txt")).Replace(vbCrLf, vbLf))
     End Sub
 
+    <Fact>
+    Public Sub APowerPointLayoutChosenInTheBoxIsUsedAndComesBack()
+        Dim project As Project = NewProject("Kran", "Bagger")
+        Dim run As Wizard = New Wizard(PowerPointPresentation.PublisherFactory.FactoryId, _
+            Sub(parametersStep As PublishStepBase)
+                Dim layout As ComboBox = DirectCast(parametersStep, PowerPointPresentation.ParametersControl).CLayout
+                layout.Focus()
+                layout.SelectedIndex = PowerPointPresentation.Layouts.WithTitleDescriptionTopImageBottom
+            End Sub).Run(project)
+        Assert.True(run.Form.WasPublishingSuccessfullyFinished)
+        Dim slides As String = File.ReadAllText(Path.Combine(Path.GetTempPath, "powerpoint-stand-in.txt"))
+        Assert.Contains("Folie 2 (Layout 20):", slides)
+        Assert.Contains("Folie 3 (Layout 20):", slides)
+        run.Record(project)
+
+        Dim shown As Integer = -1
+        Call New Wizard(PowerPointPresentation.PublisherFactory.FactoryId, _
+            Sub(parametersStep As PublishStepBase) shown = DirectCast(parametersStep, PowerPointPresentation.ParametersControl).CLayout.SelectedIndex).Run(project)
+        Assert.Equal(CInt(PowerPointPresentation.Layouts.WithTitleDescriptionTopImageBottom), shown)
+    End Sub
+
 End Class

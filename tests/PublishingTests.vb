@@ -114,4 +114,66 @@ Public Class PublishingTests
         Assert.False(File.Exists(Path.Combine(target, "bilder", "pic2.jpg")))
     End Sub
 
+    <Fact>
+    Public Sub AProjectNeverPublishedStartsWithNoDestinationChosen()
+        Dim seen As New List(Of Object)
+        Using WhenShown(Of PublishForm)( _
+            Sub(form As PublishForm)
+                Dim welcome As PublishStepWelcome = FindAll(Of PublishStepWelcome)(form).Single
+                seen.AddRange(New Object() {form.CForward.Enabled, welcome.CDescription.Text})
+                welcome.CPublishers.SelectedIndex = PublisherDirectory.Instance.IndexOfId(HtmlGallery.PublisherFactory.FactoryId)
+                seen.Add(form.CForward.Enabled)
+                form.Close()
+            End Sub)
+            Call New PublishForm().StartWizard(NewProject(NewFolder), Nothing)
+        End Using
+        Assert.Equal(New Object() {False, "", True}, seen.ToArray)
+    End Sub
+
+    <Fact>
+    Public Sub HtmlGalleryTakesTypedSecondsAndKeepsTheSubfolderForTheNextRun()
+        Dim folder As String = NewFolder()
+        Dim project As Project = NewProject(folder)
+        Dim first As Wizard = New Wizard(HtmlGallery.PublisherFactory.FactoryId, _
+            Sub(parametersStep As PublishStepBase)
+                Dim control As HtmlGallery.ParametersControl = DirectCast(parametersStep, HtmlGallery.ParametersControl)
+                control.CImagesSubfolderName.Text = "bilder"
+                control.CFolder.Text = Path.Combine(folder, "eins")
+                ' Typed into the box's own text box; the click on "Weiter" takes the focus from it.
+                Dim seconds As TextBox = FindAll(Of TextBox)(control.CAutoPlaySeconds).Single
+                seconds.Focus()
+                seconds.Text = "5"
+            End Sub).Run(project)
+        Assert.True(first.Form.WasPublishingSuccessfullyFinished)
+        Assert.Contains("content=""5; url=page2.html""", File.ReadAllText(Path.Combine(folder, "eins", "page1.html")))
+        first.Record(project)
+
+        ' In the next run the step is left and entered again, which binds a new panel before the
+        ' stored values come in; editing the folder then validates the step and writes every box back.
+        ' The arrow comes last, with the focus elsewhere.
+        Dim second As Wizard = New Wizard(HtmlGallery.PublisherFactory.FactoryId, _
+            Sub(parametersStep As PublishStepBase)
+                Dim form As PublishForm = DirectCast(parametersStep.ParentForm, PublishForm)
+                form.CBack.PerformClick()
+                form.CForward.PerformClick()
+                Dim control As HtmlGallery.ParametersControl = FindAll(Of HtmlGallery.ParametersControl)(form).Single
+                control.CFolder.Text = Path.Combine(folder, "zwei")
+                control.CAutoPlaySeconds.UpButton()
+            End Sub).Run(project)
+        Assert.True(second.Form.WasPublishingSuccessfullyFinished)
+        Assert.True(File.Exists(Path.Combine(folder, "zwei", "bilder", "pic1.jpg")))
+        Assert.Contains("content=""6; url=page2.html""", File.ReadAllText(Path.Combine(folder, "zwei", "page1.html")))
+    End Sub
+
+    <Fact>
+    Public Sub AFailedPreparationShowsTheErrorAndAsksNothingMore()
+        Dim folder As String = NewFolder()
+        File.WriteAllText(Path.Combine(folder, "style.css"), "")
+        Dim run As Wizard = New Wizard(HtmlGallery.PublisherFactory.FactoryId, _
+            Sub(parametersStep As PublishStepBase) DirectCast(parametersStep, HtmlGallery.ParametersControl).CFolder.Text = folder).Run(NewProject(folder))
+        Assert.False(run.Form.WasPublishingSuccessfullyFinished)
+        ' The error alone: the question whether to open the start page is not asked.
+        Assert.Single(run.Messages)
+    End Sub
+
 End Class

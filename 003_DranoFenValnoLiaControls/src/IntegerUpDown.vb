@@ -28,6 +28,14 @@ Public Class IntegerUpDown
         RaiseEvent IntegerValueChanged(Me, EventArgs.Empty)
     End Sub
 
+    ''' <summary>Ends the control's own change of the text.</summary>
+    ''' <remarks>Mono leaves ChangingText set when the text written is the one already shown, and then
+    ''' takes the user's next change for its own, so a number typed in was never read.</remarks>
+    Protected Overrides Sub UpdateEditText()
+        MyBase.UpdateEditText()
+        ChangingText = False
+    End Sub
+
 #Region "Event handlers"
 
     ''' <summary>Raises <see cref="IntegerValueChanged">IntegerValueChangedEventArgs</see>.</summary>

@@ -89,6 +89,8 @@ Public Class PublishStepWelcome
         ' Selection changes raise SelectedValueChanged, which fills the description and sets
         ' CanGoForward.
         CPublishers.SelectedIndex = PublisherDirectory.Instance.IndexOfId(PublishingState.Project.PublisherSettings.FindLastUsedPublisherId)
+        ' Mono raises no change event for -1, so the handler is called once for the start.
+        CPublishers_SelectedValueChanged(CPublishers, EventArgs.Empty)
     End Sub
 
     Private Sub CPublishers_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CPublishers.SelectedValueChanged

@@ -322,12 +322,13 @@ Public Class PublishingEngine
             ' A failed preparation skips all image work and goes straight to the finish stage with
             ' the aborted flag set.
             Me.myGeneralError = DirectCast(e.Result, Exception)
+            Me.myAborted = True
 
             ' Set before Finishing is raised so that handlers already see IsFinishing as True.
             Me.myIsFinishing = True
             OnFinishing()
 
-            Me.FinishWorker.RunWorkerAsync(New FinishWorkerParameters(Me.myPublisher, Me.myItems, True))
+            Me.FinishWorker.RunWorkerAsync(New FinishWorkerParameters(Me.myPublisher, Me.myItems, Me.myAborted))
 
         End If
 

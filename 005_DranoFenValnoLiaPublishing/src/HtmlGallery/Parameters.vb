@@ -164,6 +164,7 @@ Namespace HtmlGallery
         If value <> myImagesSubfolderName Then
           If IsNameValid(value) = True Then
             myImagesSubfolderName = value
+            OnImagesSubfolderNameChanged()
           Else
             Throw New ArgumentException("ImagesSubfolderName contains invalid characters.", ImagesSubFolderNameName)
           End If

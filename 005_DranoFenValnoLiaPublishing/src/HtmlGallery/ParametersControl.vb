@@ -57,7 +57,9 @@ Public Class ParametersControl
             myPublisher = DirectCast(PublishingState.Publisher, Publisher)
             CFolder.DataBindings.Add("Text", myPublisher.Parameters, "TargetFolderName")
             CImagesSubfolderName.DataBindings.Add("Text", myPublisher.Parameters, "ImagesSubfolderName")
-            CAutoPlaySeconds.DataBindings.Add("IntegerValue", myPublisher.Parameters, "AutoPlaySeconds")
+            ' Written on each change: Mono does not validate the up-down box when the focus leaves
+            ' its text box.
+            CAutoPlaySeconds.DataBindings.Add("IntegerValue", myPublisher.Parameters, "AutoPlaySeconds", False, DataSourceUpdateMode.OnPropertyChanged)
             AddHandler myPublisher.Parameters.OverwriteExistingFilesChanged, AddressOf OverwriteExistingFilesChanged
             AddHandler myPublisher.Parameters.TargetFolderNameChanged, AddressOf TargetFolderNameChangedHandler
             SetCLayout()

@@ -34,7 +34,9 @@ Namespace PowerPointPresentation
         myPublisher = CType(PublishingState.Publisher, Publisher)
         'Bind controls to properties using databinding
         CRemoveDots.DataBindings.Add("Checked", myPublisher.Parameters, "RemoveDots")
-        CLayout.DataBindings.Add("SelectedIndex", myPublisher.Parameters, "Layout")
+        ' Only shows the layout: CLayout_SelectedIndexChanged writes it, as Mono's binding cannot
+        ' turn the Integer back into a Layouts value.
+        CLayout.DataBindings.Add("SelectedIndex", myPublisher.Parameters, "Layout", False, DataSourceUpdateMode.Never)
         CUseProjectTitleForMissingImageTitles.DataBindings.Add("Checked", myPublisher.Parameters, "UseProjectTitleForMissingImageTitles")
         CMaximizeImageSpace.DataBindings.Add("Checked", myPublisher.Parameters, "MaximizeImageSpace")
         CRemoveDuplicateParagraphMarks.DataBindings.Add("Checked", myPublisher.Parameters, "RemoveDuplicateParagraphMarks")
