@@ -22,7 +22,7 @@ Public Class MainFormTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         myForm.Dispose()
-        ' Nothing a test changed stays in the settings.
+        ' What a test changed and did not save does not reach the next test.
         Settings.Default.Reload()
     End Sub
 
@@ -108,6 +108,57 @@ Public Class MainFormTests
         Assert.False(myForm.CRedo.Enabled)
     End Sub
 
+    ''' <summary>
+    ''' The texts of the image sources that the list shows.
+    ''' </summary>
+    Private Function ListedSources() As String()
+        Return FindAll(Of ImageSourceHeaderControl)(myForm.CImageSources).Where(Function(c) c.Visible).Select(Function(c) c.CDescription.Text).ToArray
+    End Function
+
+    <Fact>
+    Public Sub TheListFollowsAddsWhoseFirstOrLastNameIsNoImage()
+        Dim folder As String = NewFolder()
+        Dim images() As String = MakeImages(folder, "bild", 2)
+        Dim note As String = Path.Combine(folder, "notiz.txt")
+        File.WriteAllText(note, "")
+
+        Commands.Execute(New AddFiles(New String() {images(0), note}))
+        Assert.Equal(New String() {"Bild: " & images(0)}, ListedSources)
+        ' The list shows the image added last.
+        Commands.Execute(New AddImagesViaDragDrop(New String() {note, images(1)}))
+        Assert.Contains("Bild: " & images(1), ListedSources)
+        myForm.CUndo.PerformClick()
+        Assert.DoesNotContain("Bild: " & images(1), ListedSources)
+    End Sub
+
+    <Fact>
+    Public Sub ProjectMenuCommandsThatChangeNothingAddNoUndoStep()
+        AddImages(1)(0).Image.Title = "Kran"
+        Dim undo As String = myForm.CUndo.Text
+        Dim messages As List(Of String) = ClosingMessageBoxes(Sub() myForm.CUseFileNamesAsTitles.PerformClick())
+        myForm.CConvertFolders.PerformClick()
+        Assert.Single(messages)
+        Assert.Equal(undo, myForm.CUndo.Text)
+    End Sub
+
+    <Fact>
+    Public Sub RecentProjectsOutlastACancelledOptionsDialog()
+        Dim fileName As String = Path.Combine(NewFolder, "kran.ftcpub")
+        Call New Project().Save(fileName)
+        Settings.Default.RecentProjects = New StringCollection
+        Settings.Default.RecentProjects.Add(fileName)
+        Using form As New MainForm
+            form.Show()
+            form.CRecentProjects.DropDownItems(0).PerformClick()
+        End Using
+        Using timer As Windows.Forms.Timer = WhenShown(Of OptionDialog)(Sub(dialog) dialog.CCancel.PerformClick())
+            myForm.COptions.PerformClick()
+        End Using
+        ' As at the next start.
+        Settings.Default.Reload()
+        Assert.Equal(fileName, Settings.Default.RecentProjects(0))
+    End Sub
+
     <Fact>
     Public Sub ProjectMenuCommandsCanBeUndone()
         Dim images() As SortedImageInfo = AddImages(3)
@@ -180,11 +231,11 @@ Public Class MainFormTests
             Assert.False(TitleFontSetting.Instance.BoldTitles)
             Assert.False(FTCommunity.Settings.Instance.SortFtcCategories)
             form.WindowState = FormWindowState.Normal
-            form.ClientSize = New Size(700, 500)
+            form.ClientSize = New Size(1010, 500)
             form.CExit.PerformClick()
             Assert.False(form.Visible)
         End Using
-        Assert.Equal(New Size(700, 500), Settings.Default.MainWindowClientSize)
+        Assert.Equal(New Size(1010, 500), Settings.Default.MainWindowClientSize)
         Assert.False(Settings.Default.MainWindowMaximized)
         Settings.Default.Reload()
         Using form As New MainForm
@@ -210,6 +261,21 @@ Public Class MainFormTests
         Settings.Default.Constructor = constructor
         Settings.Default.BoldTitles = True
         Settings.Default.Save()
+    End Sub
+
+    <Fact>
+    Public Sub TheStandardLimitsShowAtOnce()
+        Dim shown As Integer
+        Using timer As Windows.Forms.Timer = WhenShown(Of OptionDialog)( _
+            Sub(dialog)
+                dialog.CLimitsMaxPublishedWidth.IntegerValue = 1024
+                dialog.CResetLimits.PerformClick()
+                shown = dialog.CLimitsMaxPublishedWidth.IntegerValue
+                dialog.CCancel.PerformClick()
+            End Sub)
+            myForm.COptions.PerformClick()
+        End Using
+        Assert.Equal(800, shown)
     End Sub
 
     <Fact>

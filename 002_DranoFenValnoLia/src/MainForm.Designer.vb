@@ -253,7 +253,7 @@ Partial Class MainForm
         'CSplitContainer.Panel2
         '
         Me.CSplitContainer.Panel2.Controls.Add(Me.CImageSources)
-        Me.CSplitContainer.Size = New System.Drawing.Size(984, 562)
+        Me.CSplitContainer.Size = New System.Drawing.Size(1000, 278)
         Me.CSplitContainer.SplitterDistance = 470
         Me.CSplitContainer.TabIndex = 1
         '
@@ -275,7 +275,8 @@ Partial Class MainForm
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(8.0!, 16.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(984, 608)
+        Me.ClientSize = New System.Drawing.Size(1000, 324)
+        Me.MinimumSize = New System.Drawing.Size(1000, 0)
         Me.Controls.Add(Me.CSplitContainer)
         Me.Controls.Add(Me.CStatusStrip)
         Me.Controls.Add(Me.CMenu)

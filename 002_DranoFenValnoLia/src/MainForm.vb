@@ -102,6 +102,8 @@ Public Class MainForm
                 .RemoveAt(.Count - 1)
             End While
         End With
+        ' Saved at once, so a cancelled options dialog, which reloads the settings, keeps the list.
+        My.Settings.Save()
         UpdateRecentProjects()
     End Sub
 
@@ -160,11 +162,15 @@ Public Class MainForm
         If My.Settings.UpgradeSettings Then
             My.Settings.Upgrade()
             My.Settings.UpgradeSettings = False
+            My.Settings.Save()
         End If
         If My.Settings.MainWindowLocation <> Point.Empty Then
             StartPosition = FormStartPosition.Manual
             Location = My.Settings.MainWindowLocation
         End If
+        ' The designer's MinimumSize widens the first start's default size, so the image list's
+        ' texts and buttons fit; the designed height of the split container lets Mono anchor the
+        ' project's fields as the project control was designed.
         ClientSize = My.Settings.MainWindowClientSize
         If My.Settings.MainWindowMaximized Then
             WindowState = FormWindowState.Maximized
@@ -283,13 +289,20 @@ Public Class MainForm
 
     Private Sub CConvertFolders_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CConvertFolders.Click
         ValidateChildren()
-        myCommands.Execute(New ConvertFoldersToFileImageSources(myProject))
+        Dim command As New ConvertFoldersToFileImageSources(myProject)
+        ' Without folders the command is empty and stays out of the history.
+        If command.Subcommands.Count > 0 Then
+            myCommands.Execute(command)
+        End If
     End Sub
 
     Private Sub CUseFileNamesAsTitles_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CUseFileNamesAsTitles.Click
         ValidateChildren()
         Dim command As New UseFileNamesAsTitles
-        myCommands.Execute(command)
+        ' Only blank titles change, so without one the command stays out of the history and counts 0.
+        If myProject.ImageSources.GetSortedImages(False).Any(Function(item) item.Image.Title.Trim.Length = 0) Then
+            myCommands.Execute(command)
+        End If
         MessageBox.Show(Me, String.Format("Es wurden {0:N0} Titel aus den Dateinamen übernommen.", command.ChangedTitles), Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
     End Sub
 

@@ -1,10 +1,11 @@
 Public Class OptionDialog
 
     Private Sub CResetLimits_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CResetLimits.Click
-        ' Bound controls show these values immediately.
-        My.Settings.MaxPublishedWidth = 800
-        My.Settings.MaxPublishedHeight = 800
-        My.Settings.MaxPublishedSizeInKB = 80
+        ' Set through the bound boxes, which write them into the settings at once: under Mono the
+        ' boxes do not follow a change made to the settings themselves.
+        CLimitsMaxPublishedWidth.IntegerValue = 800
+        CLimitsMaxPublishedHeight.IntegerValue = 800
+        CLimitsMaxPublishedSizeInKB.IntegerValue = 80
     End Sub
 
     Private Sub COK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles COK.Click

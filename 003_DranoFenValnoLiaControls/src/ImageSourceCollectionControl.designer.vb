@@ -38,7 +38,7 @@ Partial Class ImageSourceCollectionControl
         '
         'CLabelSourceViewDescription
         '
-        Me.CLabelSourceViewDescription.AutoSize = True
+        Me.CLabelSourceViewDescription.AutoSize = False
         Me.CLabelSourceViewDescription.Dock = System.Windows.Forms.DockStyle.Fill
         Me.CLabelSourceViewDescription.Location = New System.Drawing.Point(4, 0)
         Me.CLabelSourceViewDescription.Margin = New System.Windows.Forms.Padding(4, 0, 4, 0)
@@ -148,7 +148,7 @@ Partial Class ImageSourceCollectionControl
         '
         'CLabelSortViewDescription
         '
-        Me.CLabelSortViewDescription.AutoSize = True
+        Me.CLabelSortViewDescription.AutoSize = False
         Me.CLabelSortViewDescription.Location = New System.Drawing.Point(295, 0)
         Me.CLabelSortViewDescription.Name = "CLabelSortViewDescription"
         Me.CLabelSortViewDescription.Size = New System.Drawing.Size(284, 34)

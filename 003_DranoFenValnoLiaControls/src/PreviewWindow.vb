@@ -40,7 +40,8 @@ Partial Public Class PreviewWindow
             CLabel.Text = "Die Vorschau konnte nicht erstellt werden."
             CLabel.Visible = True
         Else
-            CPictureBox.Image = CType(e.Result, System.Drawing.Image)
+            ' A 32-bit copy: Mono draws nothing of a 24-bit picture that fills its whole box.
+            CPictureBox.Image = New Bitmap(CType(e.Result, System.Drawing.Image))
             CPictureBox.Size = CPictureBox.Image.Size
             CLabel.Visible = False
             CPictureBox.Visible = True

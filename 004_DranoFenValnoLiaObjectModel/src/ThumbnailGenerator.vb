@@ -123,7 +123,10 @@ Public Class ThumbnailGenerator
                 Dim thumbnail As Bitmap = Nothing
                 Dim failure As Exception = Nothing
                 Try
-                    thumbnail = item.Image.Render(item.MaxWidth, item.MaxHeight)
+                    ' A 32-bit copy: Mono draws nothing of a 24-bit picture that fills its whole box.
+                    Using rendered As Bitmap = item.Image.Render(item.MaxWidth, item.MaxHeight)
+                        thumbnail = New Bitmap(rendered)
+                    End Using
                 Catch ex As Exception
                     failure = ex
                 End Try

@@ -10,11 +10,11 @@ Namespace Commands
       If fileNames Is Nothing Then
         Throw New ArgumentNullException("fileNames")
       End If
-      Dim lastIdx As Integer = fileNames.Length - 1
+      Dim lastIdx As Integer = fileNames.Count(AddressOf ImageSourceBase.IsImage) - 1
       Dim currentIdx As Integer = 0
-      ' Only the entry at the last array index notifies on execute, and only the one at index 0
-      ' notifies on undo, which runs last because undo is reversed. With three images, entry 0
-      ' gets (False, True) and entry 2 gets (True, False).
+      ' Only the last subcommand notifies on execute, and only the first one notifies on undo,
+      ' which runs last because undo is reversed. With three images, the first gets (False, True)
+      ' and the third gets (True, False).
       For Each fileName As String In fileNames
         If ImageSourceBase.IsImage(fileName) Then
           Subcommands.Add(New AddFile( _
@@ -22,8 +22,8 @@ Namespace Commands
               currentIdx = lastIdx, _
               currentIdx = 0 _
               ))
+          currentIdx += 1
         End If
-        currentIdx += 1
       Next
     End Sub
   End Class
