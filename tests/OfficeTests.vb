@@ -68,6 +68,23 @@ Public Class OfficeTests
     End Sub
 
     <Fact>
+    Public Sub WithoutWordTheSpellCheckOfATextIsAborted()
+        ' CreateObject finds no Word while its stand-in is away.
+        Dim standIn As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "OfficeStandIns.dll")
+        File.Move(standIn, standIn & ".weg")
+        Try
+            Using checker As New DranoFen.ValnoLia.Spellchecking.MicrosoftWordSpellchecker
+                Dim corrected As String = "unberührt"
+                Assert.Equal(DranoFen.ValnoLia.Spellchecking.ISpellchecker.CheckResult.Aborted, checker.CheckSpelling("Krann", corrected))
+                Assert.Equal("unberührt", corrected)
+                Assert.StartsWith("Microsoft Word konnte nicht gestartet werden.", checker.OpenErrorMessage)
+            End Using
+        Finally
+            File.Move(standIn & ".weg", standIn)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub PublishingToWordWritesTitlesPicturesAndDescriptionsIntoATable()
         Dim project As Project = NewProject("Kran", "Kran", "Bagger")
         Dim run As Wizard = New Wizard(WordDocument.PublisherFactory.FactoryId, _

@@ -59,14 +59,16 @@ Public Class MicrosoftWordSpellchecker
 
     Public Function Open() As Boolean Implements ISpellchecker.Open
         ' Word is started once per instance and reused, so CheckSpelling works without calling
-        ' Open first.
-        If myWord Is Nothing Then
+        ' Open first. Until its scratch document exists, each call tries again.
+        If myDocument Is Nothing Then
             Try
-                myWord = CreateObject("Word.Application")
-                ' The window state and position are saved before HideWord changes them, and
-                ' Dispose restores them before Quit.
-                oldWindowState = CInt(myWord.WindowState)
-                oldTop = CInt(myWord.Top)
+                If myWord Is Nothing Then
+                    myWord = CreateObject("Word.Application")
+                    ' The window state and position are saved before HideWord changes them, and
+                    ' Dispose restores them before Quit.
+                    oldWindowState = CInt(myWord.WindowState)
+                    oldTop = CInt(myWord.Top)
+                End If
                 HideWord()
                 myDocument = myWord.Documents.Add()
                 myOpenErrorMessage = String.Empty
@@ -116,6 +118,8 @@ Public Class MicrosoftWordSpellchecker
             End If
             Return ISpellchecker.CheckResult.Corrected
         End If
+        ' Without Word nothing was checked, and correctedText stays untouched.
+        Return ISpellchecker.CheckResult.Aborted
     End Function
 
     Public Sub Close()
