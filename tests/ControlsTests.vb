@@ -81,6 +81,15 @@ Public Class ControlsTests
             Raise(cutter, "OnMouseMove", Mouse(50, 60))
             Raise(cutter, "OnMouseUp", Mouse(50, 60))
             Assert.Equal(10, image.Clipping.Left)
+
+            ' The left handle dragged past the right edge turns the frame over; the former right
+            ' edge stays where it was while the mouse goes on.
+            Raise(cutter, "OnMouseDown", Mouse(18, 63))
+            Raise(cutter, "OnMouseMove", Mouse(203, 63))
+            Raise(cutter, "OnMouseMove", Mouse(206, 63))
+            Raise(cutter, "OnMouseUp", Mouse(206, 63))
+            Assert.Equal(190, image.Clipping.Left)
+            Assert.Equal(2, image.Clipping.Right)
         End Using
     End Sub
 
@@ -118,6 +127,100 @@ Public Class ControlsTests
             Assert.Equal(RotationType.Rotate0, image.Rotation)
             Assert.Equal(0, image.Brightness)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub ImageListScrollsByVisibleRowsPastCollapsedSources()
+        Dim project As New Project
+        Dim commands As New CommandHistory(project)
+        For Each name As String In New String() {"a", "b", "c"}
+            commands.Execute(New AddFolder(New FolderImageSource(Path.GetDirectoryName(MakeImages(NewFolder, name, 3)(0)))))
+        Next
+        project.ImageSources(1).IsExpanded = False
+        Dim last As ImageInfo = project.ImageSources(2).GetAllImages(2)
+
+        Using form As New Form, list As New ImageListControl
+            form.ClientSize = New Size(700, 500)
+            list.Width = 660
+            form.Controls.Add(list)
+            form.Show()
+            list.Height = 0
+            ' Without height there is no row to measure yet.
+            list.Commands = commands
+            list.Height = 420
+            Pump(100)
+
+            ' The wheel brings the header of c to the top: the collapsed b takes one row, its
+            ' header. The last image of c shows only in part.
+            Raise(list, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 0, 0, (list.CScrollBar.Value - 5) * 120))
+            Assert.Equal(5, list.CScrollBar.Value)
+            list.SelectImage(last, False)
+            ' The image comes in at the bottom, below the one before it.
+            Assert.Equal(7, list.CScrollBar.Value)
+            Assert.Same(last, list.CurrentImage)
+
+            ' Tabbing onto the receivers above and below the rows scrolls one row.
+            Raise(Receiver(list, "ScrollUpFocusReceiver"), "OnGotFocus", EventArgs.Empty)
+            Assert.Equal(6, list.CScrollBar.Value)
+            Raise(Receiver(list, "ScrollDownFocusReceiver"), "OnGotFocus", EventArgs.Empty)
+            Assert.Equal(7, list.CScrollBar.Value)
+        End Using
+    End Sub
+
+    Private Shared Function Receiver(ByVal list As ImageListControl, ByVal name As String) As Control
+        Return DirectCast(GetType(ImageListControl).GetProperty(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(list), Control)
+    End Function
+
+    <Fact>
+    Public Sub PreviewShowsTheImageSetBeforeItOpensAndNothingAfterItIsTakenAway()
+        Dim image As New ImageInfo(MakeImages(NewFolder, "vorschau", 1, 200, 100)(0))
+        Using preview As New PreviewWindow
+            preview.Image = image
+            preview.Show()
+            PumpUntil(Function() preview.CPictureBox.Visible)
+            Assert.Same(image, preview.Image)
+
+            ' One render runs and another waits when the image is taken away.
+            preview.Image = image
+            preview.Image = image
+            preview.Image = Nothing
+            PumpUntil(Function() Not preview.CBackgroundWorker.IsBusy)
+            Pump(300)
+            Assert.False(preview.CPictureBox.Visible)
+            Assert.Equal("Bitte wählen Sie ein Bild.", preview.CLabel.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub APanelUsedOnAnObjectRecordsItsEditsAndDisposedOnesLeaveTheTitleFont()
+        Dim project As New Project
+        Dim commands As New CommandHistory(project)
+        commands.Execute(New AddFiles(MakeImages(NewFolder, "bild", 1)))
+        Dim image As ImageInfo = project.ImageSources(0).FirstImage
+        image.Title = "Alt"
+        Using form As New Form, panel As New DescribedObjectControl
+            form.Controls.Add(panel)
+            form.Show()
+            panel.Use(image, commands)
+            Assert.Equal("Alt", panel.CTitle.Text)
+            panel.CTitle.Text = "Kran"
+            panel.ValidateChildren()
+            Assert.Equal("Kran", image.Title)
+            commands.UndoLastCommand()
+            Assert.Equal("Alt", image.Title)
+        End Using
+
+        Dim bold As Boolean = TitleFontSetting.Instance.BoldTitles
+        Dim disposed As New DescribedObjectControl, disposedInfo As New ImageInfoControl
+        disposed.Dispose()
+        disposedInfo.Dispose()
+        Try
+            TitleFontSetting.Instance.BoldTitles = Not bold
+            Assert.Equal(bold, disposed.CTitle.Font.Bold)
+            Assert.Equal(bold, disposedInfo.CTitle.Font.Bold)
+        Finally
+            TitleFontSetting.Instance.BoldTitles = bold
+        End Try
     End Sub
 
 End Class

@@ -10,6 +10,8 @@ Partial Class DescribedObjectControl
 		If disposing AndAlso components IsNot Nothing Then
 			components.Dispose()
 		End If
+		' The shared title font setting no longer reaches this control.
+		RemoveHandler TitleFontSetting.Instance.BoldTitlesChanged, AddressOf Me.BoldTitlesChangedHandler
 		MyBase.Dispose(disposing)
 	End Sub
 

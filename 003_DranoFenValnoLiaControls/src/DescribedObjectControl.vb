@@ -55,8 +55,7 @@ Public Class DescribedObjectControl
 		End If
 	End Sub
 	''' <summary>
-	''' Only stores target and history; no recorders are built here, since bindings are rebuilt only
-	''' by the Commands and Target setters.
+	''' Releases the recorders of the previous object and builds them for this target and history.
 	''' </summary>
 	Public Sub Use(ByVal target As DescribedObject, ByVal commands As CommandHistory)
 		If target Is Nothing Then
@@ -65,8 +64,10 @@ Public Class DescribedObjectControl
 		If commands Is Nothing Then
 			Throw New ArgumentNullException("commands")
 		End If
+		ReleaseBindings()
 		myTarget = target
 		myCommands = commands
+		CreateBindings()
 	End Sub
 	Public Property Commands() As CommandHistory
 		Get

@@ -340,8 +340,12 @@ Public Class ImageCutter
                 myClipping = myImage.Clipping
 
                 '
-                ' Load the original image and clip to the image size.
+                ' Load the original image and clip to the image size. The bitmap of the
+                ' previous image is released first.
                 '
+                If originalImage IsNot Nothing Then
+                    originalImage.Dispose()
+                End If
                 originalImage = myImage.LoadImage()
                 myImage.Clipping.Limit(originalImage, myImage.Rotation)
 
@@ -589,6 +593,11 @@ Public Class ImageCutter
     ''' </note>
     ''' </remarks>
     Sub RefreshImage()
+
+        ' Every path below replaces the preview, so the previous one is released here.
+        If previewImage IsNot Nothing Then
+            previewImage.Dispose()
+        End If
 
         If originalImage Is Nothing Then
 
@@ -970,13 +979,18 @@ Public Class ImageCutter
             Else
                 Dim deltaX, deltaY As Integer
 
+                ' Each move starts again from the frame as it was when the drag began, so an edge
+                ' that a mirrored frame put on the other side stays where it was.
+                focusRectangle = dragStartFocusRectangle
+
                 ' Denkt daran, dass das Bild verändert wird.
                 Select Case draggedHandle
                     Case GrabHandle.LeftTop
                         ' Each delta is the mouse travel since the drag began, minus how far the
-                        ' edge has already moved. The edge therefore follows the mouse absolutely,
+                        ' edge has already moved, which is nothing since the frame starts again
+                        ' from the drag's start. The edge therefore follows the mouse absolutely,
                         ' and no error builds up across moves. Example: start Left 50, mouse now
-                        ' 10 to the right, current Left 55 gives deltaX 5 and Left 60.
+                        ' 10 to the right gives deltaX 10 and Left 60.
                         deltaX = e.X - dragStart.X + dragStartFocusRectangle.Left - focusRectangle.Left
                         deltaY = e.Y - dragStart.Y + dragStartFocusRectangle.Top - focusRectangle.Top
 

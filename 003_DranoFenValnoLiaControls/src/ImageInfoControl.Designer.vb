@@ -8,6 +8,8 @@ Partial Class ImageInfoControl
         If disposing AndAlso components IsNot Nothing Then
             components.Dispose()
         End If
+        ' The shared title font setting no longer reaches this control.
+        RemoveHandler TitleFontSetting.Instance.BoldTitlesChanged, AddressOf BoldTitlesChangedHandler
         MyBase.Dispose(disposing)
     End Sub
 
@@ -133,7 +135,6 @@ Partial Class ImageInfoControl
         Me.CTopBar.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.CTopBar.BackColor = System.Drawing.SystemColors.GradientInactiveCaption
-        Me.CTopBar.Controls.Add(Me.CBottomBar)
         Me.CTopBar.Location = New System.Drawing.Point(0, 0)
         Me.CTopBar.Name = "CTopBar"
         Me.CTopBar.Size = New System.Drawing.Size(400, 2)
@@ -178,6 +179,7 @@ Partial Class ImageInfoControl
         Me.Controls.Add(Me.CTurnRight)
         Me.Controls.Add(Me.CTurnLeft)
         Me.Controls.Add(Me.CTopBar)
+        Me.Controls.Add(Me.CBottomBar)
         Me.Controls.Add(Me.CWaitLabel)
         Me.Controls.Add(Me.CEdit)
         Me.Controls.Add(Me.CDescription)

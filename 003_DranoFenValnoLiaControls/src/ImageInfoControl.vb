@@ -151,6 +151,8 @@ Public Class ImageInfoControl
             ' Any failure from validation, cloning, the dialog or the command ends here, and
             ' ImageEdited is not raised.
             MessageBox.Show(Me, "Das Bild kann nicht bearbeitet werden.", Me.ParentForm.Text, MessageBoxButtons.OK, MessageBoxIcon.Hand)
+        Finally
+            Dialog.Dispose()
         End Try
     End Sub
 

@@ -46,12 +46,13 @@ Public Class ImageListControl
 
         ''' <summary>
         ''' Grows the pool until the controls' combined height covers the parent's client height,
-        ''' and always creates at least one control once the parent has height. Existing controls
-        ''' are only resized, never removed. Returns True only when new controls were created.
+        ''' and always creates at least one control, even for a parent without height, so that
+        ''' ControlHeight can be read. Existing controls are only resized, never removed. Returns
+        ''' True only when new controls were created.
         ''' </summary>
         Public Function EnsureControls(ByVal parent As Control, ByVal width As Integer) As Boolean
             Dim controlEnsured As Boolean = Nothing
-            If parent.ClientRectangle.Height > 0 Then
+            If parent.ClientRectangle.Height > 0 OrElse myControls.Count = 0 Then
                 For Each Ctrl As ControlType In myControls
                     Ctrl.Width = width
                 Next
@@ -104,8 +105,7 @@ Public Class ImageListControl
         End Sub
 
         ''' <summary>
-        ''' Needs at least one control, so EnsureControls must have run against a parent with
-        ''' positive height.
+        ''' Needs at least one control, so EnsureControls must have run.
         ''' </summary>
         Public ReadOnly Property ControlHeight() As Integer
             Get
@@ -583,7 +583,7 @@ Public Class ImageListControl
     ''' </summary>
     Private Sub ScrollUpFocusReceiver_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles ScrollUpFocusReceiver.GotFocus
         If Me.myFirstVisibleMemberIndex > 0 Then
-            ScrollTo(Me.myFirstVisibleMemberIndex - 1)
+            ScrollTo(CScrollBar.Value - 1)
             Dim newControl As Control = Nothing
             Dim newControlTop As Integer = Integer.MaxValue
             For Each Control As Control In CPanel.Controls
@@ -604,7 +604,7 @@ Public Class ImageListControl
     ''' </summary>
     Private Sub ScrollDownFocusReceiver_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles ScrollDownFocusReceiver.GotFocus
         If Me.myFirstVisibleMemberIndex < Me.myScrollableMembers.Count - 1 Then
-            ScrollTo(Me.myFirstVisibleMemberIndex + 1)
+            ScrollTo(CScrollBar.Value + 1)
             Dim newControl As Control = Nothing
             Dim newControlTop As Integer = Integer.MinValue
             For Each Control As Control In CPanel.Controls
@@ -711,14 +711,16 @@ Public Class ImageListControl
         If scrollIndex = -1 Then
             Return EnsureVisible(Nothing)
         End If
-        ' When scrolling down, scrollIndex steps back while the preceding member still fits above
-        ' the target, so the target ends up near the bottom rather than at the top. Example:
+        ' When scrolling down, scrollIndex steps back while the preceding visible member still fits
+        ' above the target, so the target ends up near the bottom rather than at the top. Example:
         ' client height 300 with 100-pixel rows leaves spaceLeft 200, so two rows fit above.
-        If scrollIndex > myFirstVisibleMemberIndex Then
+        ' scrollIndex counts visible members, as the scrollbar value does.
+        If scrollIndex > CScrollBar.Value Then
             Dim spaceLeft As Integer = ClientHeight() - myImageInfoManager.ControlHeight
-            While (scrollIndex > 0) AndAlso myScrollableMembers(scrollIndex - 1).ControlHeight <= spaceLeft
+            Dim visibleMembers As List(Of ScrollableMemberBase) = myScrollableMembers.FindAll(Function(member) member.Visible)
+            While (scrollIndex > 0) AndAlso visibleMembers(scrollIndex - 1).ControlHeight <= spaceLeft
                 scrollIndex -= 1
-                spaceLeft -= myScrollableMembers(scrollIndex).ControlHeight
+                spaceLeft -= visibleMembers(scrollIndex).ControlHeight
             End While
         End If
         ScrollTo(scrollIndex)

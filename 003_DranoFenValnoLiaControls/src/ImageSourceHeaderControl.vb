@@ -150,10 +150,11 @@ Partial Public Class ImageSourceHeaderControl
             ' mySource still holds. Otherwise the old source would keep driving this header.
             RemoveHandlers()
             mySource = value
+            ' SetText clears the description when the source becomes Nothing.
+            SetText()
             ' SetExpandedButton dereferences mySource, so these steps run only for a non-null
             ' source.
             If mySource IsNot Nothing Then
-                SetText()
                 SetExpandedButton()
                 AddHandlers()
             End If

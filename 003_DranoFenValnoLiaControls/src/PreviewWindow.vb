@@ -34,7 +34,9 @@ Partial Public Class PreviewWindow
     Private Sub CBackgroundWorker_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) _
      Handles CBackgroundWorker.RunWorkerCompleted
         Text = "Vorschau wie veröffentlicht"
-        If e.Result Is Nothing Then
+        If myImage Is Nothing Then
+            ' The image was taken away while this render ran, so the prompt stays.
+        ElseIf e.Error IsNot Nothing OrElse e.Result Is Nothing Then
             CPictureBox.Visible = False
             CPictureBox.Image = Nothing
             CLabel.Text = "Die Vorschau konnte nicht erstellt werden."
@@ -64,11 +66,14 @@ Partial Public Class PreviewWindow
         End If
     End Sub
 
-    ''' <summary>Sets <see cref="Image">Image</see> to nothing and updates the screen.</summary>
+    ''' <summary>Shows the prompt unless an <see cref="Image">Image</see> was set before.</summary>
     Private Sub PreviewWindow_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) _
      Handles MyBase.Load
-        ' This shows the prompt to choose an image until the first Image is set.
-        Image = Nothing
+        ' This shows the prompt to choose an image until the first Image is set. An image set
+        ' before the window was shown is kept, and its render starts once the window is visible.
+        If myImage Is Nothing Then
+            Image = Nothing
+        End If
     End Sub
 
     ''' <summary>Starts the rendering of the dispatched image if the window becomes visible.</summary>
@@ -91,6 +96,8 @@ Partial Public Class PreviewWindow
         Set(ByVal value As ImageInfo)
             myImage = value
             If myImage Is Nothing Then
+                ' A clone still waiting is dropped with the image.
+                dispatchedImage = Nothing
                 CPictureBox.Visible = False
                 CPictureBox.Image = Nothing
                 CLabel.Text = "Bitte wählen Sie ein Bild."
