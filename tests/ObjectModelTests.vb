@@ -110,6 +110,11 @@ Public Class ObjectModelTests
         Assert.Same(last, project.ImageSources.GetSortedImages(False)(1).Image)
         commands.UndoLastCommand()
         Assert.Same(last, project.ImageSources.GetSortedImages(False)(2).Image)
+        ' The first image cannot move up; undoing that changes nothing either.
+        commands.Execute(New ChangeImageOrder(images(0).Image, ChangeImageOrder.MoveDirection.Up))
+        commands.UndoLastCommand()
+        Assert.Same(images(0).Image, project.ImageSources.GetSortedImages(False)(0).Image)
+        Assert.Same(last, project.ImageSources.GetSortedImages(False)(2).Image)
 
         images(0).Image.Title = "Behalten"
         Dim useNames As New UseFileNamesAsTitles
@@ -170,14 +175,59 @@ Public Class ObjectModelTests
         images(1).Image.PublishingOrder = 4
         images(2).Image.PublishingOrder = 4
         images(1).Image.Publish = False
+        Dim statisticsChanges As Integer = 0
+        AddHandler project.ImageSources.StatisticsChanged, Sub() statisticsChanges += 1
 
         Dim published() As SortedImageInfo = project.ImageSources.GetSortedImages(True)
+        ' The renumbering is told once.
+        Assert.Equal(1, statisticsChanges)
         Assert.Equal(2, published.Length)
         Assert.Same(images(2).Image, published(0).Image)
         Assert.Same(images(0).Image, published(1).Image)
         Assert.Equal(0, images(1).Image.PublishingOrder)
         Assert.Equal(1, images(2).Image.PublishingOrder)
         Assert.Equal(2, images(0).Image.PublishingOrder)
+    End Sub
+
+    <Fact>
+    Public Sub APictureTooBigEvenAtTheLowestQualityIsStillRendered()
+        Dim fileName As String = Path.Combine(NewFolder, "rauschen.jpg")
+        Dim random As New Random(1)
+        Using noise As New Bitmap(800, 600)
+            For y As Integer = 0 To noise.Height - 1
+                For x As Integer = 0 To noise.Width - 1
+                    noise.SetPixel(x, y, Color.FromArgb(random.Next(256), random.Next(256), random.Next(256)))
+                Next
+            Next
+            noise.Save(fileName, Imaging.ImageFormat.Jpeg)
+        End Using
+        Dim image As New ImageInfo(fileName)
+        image.Limits.MaxPublishedSizeInKB = 1
+        Using rendered As Bitmap = image.RenderAsPublished(False)
+            Assert.NotNull(rendered)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SharpeningKeepsFlatAreasAndTreatsEveryRowAlike()
+        Using picture As New Bitmap(20, 12, Imaging.PixelFormat.Format24bppRgb)
+            ' A dark left half and a light right half: every row is the same.
+            For y As Integer = 0 To picture.Height - 1
+                For x As Integer = 0 To picture.Width - 1
+                    picture.SetPixel(x, y, If(x < 10, Color.FromArgb(100, 100, 100), Color.FromArgb(150, 150, 150)))
+                Next
+            Next
+            ImageSharper.SharpenBitmap(picture, 1)
+            Assert.Equal(100, picture.GetPixel(4, 5).R)
+            Assert.Equal(150, picture.GetPixel(15, 5).R)
+            ' The edge is steeper than before.
+            Assert.True(picture.GetPixel(9, 5).R < 100 AndAlso picture.GetPixel(10, 5).R > 150)
+            For x As Integer = 0 To picture.Width - 1
+                For y As Integer = 2 To picture.Height - 2
+                    Assert.Equal(picture.GetPixel(x, 1), picture.GetPixel(x, y))
+                Next
+            Next
+        End Using
     End Sub
 
 End Class

@@ -214,7 +214,10 @@ Public Class ClipInfo
   ''' </summary>
   ''' <returns>identical and independent copy of clipping values</returns>
   Public Function Clone() As ClipInfo
-    Return CType(MemberwiseClone(), ClipInfo)
+    ' A new instance, so the listeners of this one are not copied along.
+    Dim result As New ClipInfo
+    result.CopyFrom(Me)
+    Return result
   End Function
 
   ''' <summary>

@@ -717,7 +717,6 @@ Public Class ImageInfo
         Else
             Rotation += 1
         End If
-        OnRotationChanged()
 
         Clipping.RotateRight()
 
@@ -969,6 +968,7 @@ Public Class ImageInfo
                     New Rectangle(0, 0, newImage.Width, newImage.Height), _
                     horzCrop, vertCrop, croppedWidth, croppedHeight, _
                     GraphicsUnit.Pixel, attr)
+                attr.Dispose()
 
             Else
                 newGraphics.DrawImage(fullImage, _

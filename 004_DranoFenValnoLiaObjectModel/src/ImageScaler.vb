@@ -239,8 +239,9 @@ Public Class ImageScaler
             End Select
         End While
 
-        ' Steps down one quality point, once, with no further size check.
-        If Me.CompareSize(fileSize, currentQuality) = SizeState.TooBig Then
+        ' Steps down one quality point, once, with no further size check. Quality 0 is the lowest
+        ' and stays.
+        If currentQuality > 0 AndAlso Me.CompareSize(fileSize, currentQuality) = SizeState.TooBig Then
             fileSize = Me.GetFileSize(picture, currentQuality - 1, stream)
         End If
 

@@ -9,8 +9,9 @@ Imports System.Threading
 Public Module ImageSharper
 
     ''' <summary>
-    ''' One copy exists per thread. Clone is shallow, so Weights and PixelData are shared, and
-    ''' only scalars such as YMin and YMax are per thread.
+    ''' One copy exists per thread. Clone is shallow, so Weights, SourceData and PixelData are
+    ''' shared, and only scalars such as YMin and YMax are per thread. The kernel reads the
+    ''' unchanged SourceData and writes PixelData, so no pixel sees an already sharpened neighbour.
     ''' </summary>
     Private Structure RenderPortionParameters
         Public Weights As Integer()()
@@ -27,6 +28,7 @@ Public Module ImageSharper
         Public WeightsHeight As Integer
         Public Stride As Integer
         Public PixelData() As Byte
+        Public SourceData() As Byte
 
         Public Function Clone() As RenderPortionParameters
             Return DirectCast(Me.MemberwiseClone, RenderPortionParameters)
@@ -145,6 +147,11 @@ Public Module ImageSharper
             For x As Integer = parameters.XMin To parameters.XMax
                 Dim imgIndex As Integer
 
+                ' Each pixel starts its sums afresh.
+                blue = 0
+                green = 0
+                red = 0
+
                 ' Starts at the kernel window's top-left. FXOffset and FYOffset are minus half
                 ' the kernel size.
                 index = (y + parameters.FYOffset) * parameters.Stride + (x + parameters.FXOffset) * 3
@@ -156,9 +163,9 @@ Public Module ImageSharper
                     For j As Integer = 0 To parameters.WeightsWidth - 1
                         Dim factor As Integer
                         factor = weightsLine(j)
-                        blue += parameters.PixelData(index) * factor
-                        green += parameters.PixelData(imgIndex) * factor
-                        red += parameters.PixelData(imgIndex + 1) * factor
+                        blue += parameters.SourceData(index) * factor
+                        green += parameters.SourceData(imgIndex) * factor
+                        red += parameters.SourceData(imgIndex + 1) * factor
                         index += 3
                         imgIndex += 3
                     Next
@@ -229,6 +236,7 @@ Public Module ImageSharper
                     ReDim parameters.PixelData(0 To parameters.Stride * parameters.BitmapHeight - 1)
                     imageData = data.Scan0
                     Marshal.Copy(imageData, parameters.PixelData, 0, parameters.PixelData.Length)
+                    parameters.SourceData = CType(parameters.PixelData.Clone(), Byte())
 
                     If useAllProcessors AndAlso _
                         Environment.ProcessorCount > 1 Then

@@ -146,6 +146,7 @@ Public Class ImageSourceCollection
 
   Private myRecordOnlyOnStaticsChanged As Boolean
   Private myRaiseStatisticsChangedDeferred As Boolean
+  Private myRaisingStatisticsChangedDeferred As Boolean
 
   ''' <summary>
   ''' Sorts all images by PublishingOrder and renumbers them 0..n-1, removing gaps and duplicates.
@@ -175,18 +176,22 @@ Public Class ImageSourceCollection
     orderedImages.Sort()
 
     ' Setting PublishingOrder may raise statistics events. These are only recorded here, then
-    ' raised at most once.
+    ' raised at most once. A listener that sorts again while the event is raised only records
+    ' its changes, which the next call raises: while an image sits in two sources for a moment,
+    ' as when a folder is converted, every renumbering changes it.
     myRecordOnlyOnStaticsChanged = True
     index = 0
     For Each item As SortImageInfo In orderedImages
       item.Info.Image.PublishingOrder = index
       index += 1
     Next
-    If myRaiseStatisticsChangedDeferred Then
-      myRaiseStatisticsChangedDeferred = False
-      OnStatisticsChanged()
-    End If
     myRecordOnlyOnStaticsChanged = False
+    If myRaiseStatisticsChangedDeferred AndAlso Not myRaisingStatisticsChangedDeferred Then
+      myRaiseStatisticsChangedDeferred = False
+      myRaisingStatisticsChangedDeferred = True
+      OnStatisticsChanged()
+      myRaisingStatisticsChangedDeferred = False
+    End If
 
     ' With no matching images this creates an empty array.
     Dim result(count - 1) As SortedImageInfo

@@ -1,6 +1,7 @@
 Namespace Commands
   ''' <summary>
-  ''' Swaps an image with its neighbour in publishing order. Undo moves it one step the other way.
+  ''' Swaps an image with its neighbour in publishing order. Undo moves it one step the other way,
+  ''' if Execute moved it.
   ''' </summary>
   Public Class ChangeImageOrder
     Inherits CommandBase
@@ -31,6 +32,7 @@ Namespace Commands
           swappingImage.DeferStatisticsChanged = True
           myImage.PublishingOrder -= 1
           swappingImage.PublishingOrder += 1
+          myMoved = True
           myImage.DeferStatisticsChanged = False
           swappingImage.DeferStatisticsChanged = False
           Project.ImageSources.OnListChanged( _
@@ -44,6 +46,7 @@ Namespace Commands
           swappingImage.DeferStatisticsChanged = True
           myImage.PublishingOrder += 1
           swappingImage.PublishingOrder -= 1
+          myMoved = True
           myImage.DeferStatisticsChanged = False
           swappingImage.DeferStatisticsChanged = False
           Project.ImageSources.OnListChanged( _
@@ -55,6 +58,7 @@ Namespace Commands
 
     Private myImage As ImageInfo
     Private myMoveUp As Boolean
+    Private myMoved As Boolean
     Public Sub New(ByVal image As ImageInfo, ByVal direction As MoveDirection)
       If image Is Nothing Then
         Throw New ArgumentNullException("image")
@@ -70,11 +74,14 @@ Namespace Commands
     End Property
 
     Public Overrides Sub Execute()
+      myMoved = False
       MoveImage(myMoveUp)
     End Sub
 
     Public Overrides Sub Undo()
-      MoveImage(Not myMoveUp)
+      If myMoved Then
+        MoveImage(Not myMoveUp)
+      End If
     End Sub
   End Class
 End Namespace

@@ -53,8 +53,11 @@ Namespace Commands
               End If
             End If
           Next
-          If myFocusImage Is Nothing AndAlso images.Length > 0 Then
-            myFocusImage = images(images.Length - 1).Image
+          ' Otherwise the focus goes to the last image of another source.
+          If myFocusImage Is Nothing Then
+            For Each sii As SortedImageInfo In images
+              If sii.Source IsNot source Then myFocusImage = sii.Image
+            Next
           End If
 
           .Remove(source)
