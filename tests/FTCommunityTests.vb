@@ -55,6 +55,8 @@ Public Class FTCommunityTests
                     Dim control As FTCommunity.ParametersControl = DirectCast(parametersStep, FTCommunity.ParametersControl)
                     PumpUntil(Function() control.Enabled AndAlso control.CCategory.Nodes(0).Text <> "(Kategorien werden geladen)")
                     topLevel = control.CCategory.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray
+                    ' A bracket is searched for as it is.
+                    control.CSearchText.Text = "["
                     control.CSearchText.Text = "bagg"
                     found = control.CCategory.SelectedNode.Text
                     control.CImagePrefix.Text = "kran"

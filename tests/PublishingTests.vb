@@ -131,6 +131,28 @@ Public Class PublishingTests
     End Sub
 
     <Fact>
+    Public Sub TheDestinationStepFollowsThePanelOfANewlyChosenService()
+        Dim seen As New List(Of Boolean)
+        Using WhenShown(Of PublishForm)( _
+            Sub(form As PublishForm)
+                Dim welcome As PublishStepWelcome = FindAll(Of PublishStepWelcome)(form).Single
+                welcome.CPublishers.SelectedIndex = PublisherDirectory.Instance.IndexOfId(HtmlGallery.PublisherFactory.FactoryId)
+                form.CForward.PerformClick()
+                FindAll(Of HtmlGallery.ParametersControl)(form).Single.CFolder.Text = NewFolder()
+                seen.Add(form.CForward.Enabled)
+                ' A folder publisher for a project without images has no folder yet.
+                form.CBack.PerformClick()
+                welcome.CPublishers.SelectedIndex = PublisherDirectory.Instance.IndexOfId(FileSystem.PublisherFactory.FactoryId)
+                form.CForward.PerformClick()
+                seen.Add(form.CForward.Enabled)
+                form.Close()
+            End Sub)
+            Call New PublishForm().StartWizard(New Project, Nothing)
+        End Using
+        Assert.Equal(New Boolean() {True, False}, seen.ToArray)
+    End Sub
+
+    <Fact>
     Public Sub HtmlGalleryTakesTypedSecondsAndKeepsTheSubfolderForTheNextRun()
         Dim folder As String = NewFolder()
         Dim project As Project = NewProject(folder)
@@ -174,6 +196,30 @@ Public Class PublishingTests
         Assert.False(run.Form.WasPublishingSuccessfullyFinished)
         ' The error alone: the question whether to open the start page is not asked.
         Assert.Single(run.Messages)
+    End Sub
+
+    <Fact>
+    Public Sub TheEngineRunsFromThePreparationToTheEndWithNothingStarted()
+        Dim folder As String = NewFolder()
+        ' The engine reports back to the thread it started on, which in the wizard is the UI thread.
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
+        For Each project As Project In New Project() {New Project, NewProject(folder)}
+            Dim publisher As FileSystem.Publisher = DirectCast(New FileSystem.PublisherFactory().CreatePublisher, FileSystem.Publisher)
+            publisher.Project = project
+            publisher.Parameters.TargetFolderName = Path.Combine(folder, "ziel")
+            Dim engine As New PublishingEngine(project, publisher, Nothing)
+            Dim finished As Boolean = False
+            AddHandler engine.PublishingFinished, Sub() finished = True
+            ClosingMessageBoxes( _
+                Sub()
+                    engine.StartPublishing()
+                    ' An abort during the preparation leaves every image undone.
+                    If project.ImageSources.Count > 0 Then engine.AbortPublishing()
+                    PumpUntil(Function() finished)
+                End Sub)
+            Assert.Equal(0, engine.FinishedItems)
+        Next
+        Assert.Empty(Directory.GetFiles(Path.Combine(folder, "ziel")))
     End Sub
 
 End Class

@@ -33,6 +33,9 @@ Public Partial Class PublishStepParameters
             Me.Controls.Add(parameterControl)
             parameterControl.Dock = DockStyle.Fill
             parameterControl.PublishingState = PublishingState
+            ' The new panel's state holds from the start, not only after its next change.
+            Me.CanGoBack = parameterControl.CanGoBack
+            Me.CanGoForward = parameterControl.CanGoForward
         End If
     End Sub
 
@@ -65,11 +68,14 @@ Public Partial Class PublishStepParameters
         End If
 
         ' The saved settings for this service are copied into its parameters before the panel's
-        ' EnterStep, so the panel starts with the stored values.
-        Dim PI As ObjectModel.PublisherSetting = Me.PublishingState.Project.PublisherSettings.Find(Me.PublishingState.Publisher.PublisherParameters.FactoryId)
-        If PI IsNot Nothing Then Me.PublishingState.Publisher.PublisherParameters.TakeValues(PI.Parameters)
+        ' EnterStep, so the panel starts with the stored values. Without a service there is no
+        ' panel.
+        If Me.PublishingState.Publisher IsNot Nothing Then
+            Dim PI As ObjectModel.PublisherSetting = Me.PublishingState.Project.PublisherSettings.Find(Me.PublishingState.Publisher.PublisherParameters.FactoryId)
+            If PI IsNot Nothing Then Me.PublishingState.Publisher.PublisherParameters.TakeValues(PI.Parameters)
 
-        parameterControl.EnterStep()
+            parameterControl.EnterStep()
+        End If
 
     End Sub
 

@@ -219,8 +219,7 @@ Public Class PublishingEngine
     Private myItems As New PublishingItemCollection
     Private queue As New Queue(Of PublishingItem)
     ''' <summary>
-    ''' Counts only items that completed without an exception; the quality statistics divide by this
-    ''' number.
+    ''' Counts only items that were published; the quality statistics divide by this number.
     ''' </summary>
     Private myFinishedItems As Integer
     Private myPublisher As IPublisher
@@ -317,6 +316,14 @@ Public Class PublishingEngine
             OnPublishing()
             Me.DispatchWork()
 
+            ' With nothing to publish, or after an abort during preparation, no worker was
+            ' started, so no completion handler will start the finish stage.
+            If Not Me.myIsRunning Then
+                Me.myIsFinishing = True
+                OnFinishing()
+                Me.FinishWorker.RunWorkerAsync(New FinishWorkerParameters(Me.myPublisher, Me.myItems, Me.myAborted))
+            End If
+
         Else
 
             ' A failed preparation skips all image work and goes straight to the finish stage with
@@ -409,6 +416,9 @@ Public Class PublishingEngine
                 Finally
                     image.Dispose()
                 End Try
+            ElseIf image IsNot Nothing Then
+                ' Aborted after rendering: the rendered bitmap is not compressed, only released.
+                image.Dispose()
             End If
 
             ' With a multithreaded publisher the item is published on this worker thread.
@@ -500,6 +510,9 @@ Public Class PublishingEngine
                         ' this point.
                         item.ScaledImageStream.Dispose()
                     End Try
+                ElseIf item.ScaledImageStream IsNot Nothing Then
+                    ' Aborted before publishing: the stream is only released.
+                    item.ScaledImageStream.Dispose()
                 End If
 
                 If Me.myAborted Then
@@ -513,6 +526,11 @@ Public Class PublishingEngine
                 OnPublishingStateChanged(New PublishingStateChangedEventArgs(item))
 
             End If
+
+        End If
+
+        ' An aborted or unpublished item adds nothing to the count and the statistics either.
+        If item.State = PublishingItemState.Finished Then
 
             ' Increment finished items
             Me.myFinishedItems += 1
@@ -671,9 +689,10 @@ Public Class PublishingEngine
             OnPreparing()
             Me.PrepareWorker.RunWorkerAsync(New PrepareWorkerParameters(Me.myPublisher, Me.myItems))
         Catch ex As Exception
-            YieldError(ex)
-        Finally
+            ' Only a start that failed leaves the engine idle; a running preparation counts as
+            ' running.
             Me.myIsRunning = False
+            YieldError(ex)
         End Try
 
     End Sub

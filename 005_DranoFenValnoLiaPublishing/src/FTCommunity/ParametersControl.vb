@@ -109,8 +109,9 @@ Public Class ParametersControl
         If CSearchText.Text.Length > 0 And myNumberedNodes.Count > 0 Then
 
             ' Both sides are uppercased with the current culture, so matching ignores case.
-            ' Characters such as ?, # and [ in the search text act as Like wildcards.
-            Dim searchPattern As String = "*" & CSearchText.Text.ToUpper(Globalization.CultureInfo.CurrentCulture) & "*"
+            ' Characters such as ?, # and * in the search text act as Like wildcards. An opening
+            ' bracket would start a character list, so it is taken as itself.
+            Dim searchPattern As String = "*" & CSearchText.Text.ToUpper(Globalization.CultureInfo.CurrentCulture).Replace("[", "[[]") & "*"
 
             'Ausgangsknoten bestimmen
             Dim currentPosition As Integer

@@ -4,8 +4,10 @@ Public Class ParametersControl
     Private myPublisher As Publisher
 
     Private Sub CheckGoForward()
-        ' Going forward needs a non-blank folder that exists or whose parent exists.
+        ' Going forward needs a non-blank folder of valid path characters that exists or whose
+        ' parent exists.
         CanGoForward = myPublisher.Parameters.TargetFolderName.Trim().Length > 0 AndAlso _
+                       myPublisher.Parameters.TargetFolderName.IndexOfAny(IO.Path.GetInvalidPathChars()) < 0 AndAlso _
                        (IO.Directory.Exists(myPublisher.Parameters.TargetFolderName) OrElse _
                         IO.Directory.Exists(IO.Path.GetDirectoryName(myPublisher.Parameters.TargetFolderName)))
     End Sub

@@ -379,7 +379,8 @@ Namespace HtmlGallery
       Dim tempLayout As Integer
       source.Find(LayoutName, tempLayout)
       Try
-        Layout = CType(tempLayout, HtmlLayout)
+        ' A number outside the enum converts without error, so it is left out here.
+        If [Enum].IsDefined(GetType(HtmlLayout), tempLayout) Then Layout = CType(tempLayout, HtmlLayout)
       Catch ex As Exception
         ' Wenn der Wert ungültig war, bleibt der aktuelle Wert erhalten.
       End Try
@@ -390,7 +391,7 @@ Namespace HtmlGallery
       Dim tempHtmlFileSuffix As Integer
       source.Find(HtmlFileSuffixName, tempHtmlFileSuffix)
       Try
-        HtmlFileSuffix = CType(tempHtmlFileSuffix, HtmlFileSuffixes)
+        If [Enum].IsDefined(GetType(HtmlFileSuffixes), tempHtmlFileSuffix) Then HtmlFileSuffix = CType(tempHtmlFileSuffix, HtmlFileSuffixes)
       Catch ex As Exception
         ' Wenn der Wert ungültig war, bleibt der aktuelle Wert erhalten.
       End Try

@@ -6,9 +6,10 @@ Public Class ParametersControl
     Inherits PublishStepBase
 
     Private Sub CheckGoForward()
-        ' Going forward needs a non-blank folder that exists or whose parent exists, plus a valid
-        ' images subfolder name.
+        ' Going forward needs a non-blank folder of valid path characters that exists or whose
+        ' parent exists, plus a valid images subfolder name.
         CanGoForward = myPublisher.Parameters.TargetFolderName.Trim().Length > 0 AndAlso _
+                       myPublisher.Parameters.TargetFolderName.IndexOfAny(IO.Path.GetInvalidPathChars()) < 0 AndAlso _
                        (IO.Directory.Exists(myPublisher.Parameters.TargetFolderName) OrElse _
                         IO.Directory.Exists(IO.Path.GetDirectoryName(myPublisher.Parameters.TargetFolderName))) AndAlso _
                        Parameters.IsNameValid(CImagesSubfolderName.Text)
@@ -94,9 +95,10 @@ Public Class ParametersControl
     End Sub
 
     Private Sub CFileNames_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CFileNames.Click
-        Dim NamesDialog As New FileNamesDialog
-        NamesDialog.SetParameters(myPublisher.Parameters)
-        NamesDialog.ShowDialog(Me)
+        Using NamesDialog As New FileNamesDialog
+            NamesDialog.SetParameters(myPublisher.Parameters)
+            NamesDialog.ShowDialog(Me)
+        End Using
     End Sub
 
 End Class

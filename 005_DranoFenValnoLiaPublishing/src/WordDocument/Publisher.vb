@@ -188,8 +188,10 @@ Namespace WordDocument
                 VCurrentSelection.Style = myParameters.StyleImageDescription
                 ' Each image replaces whatever is on the clipboard, then it is pasted at the
                 ' selection.
-                My.Computer.Clipboard.SetImage(System.Drawing.Image.FromStream(scaledImageStream))
-                VCurrentSelection.Paste()
+                Using picture As System.Drawing.Image = System.Drawing.Image.FromStream(scaledImageStream)
+                    My.Computer.Clipboard.SetImage(picture)
+                    VCurrentSelection.Paste()
+                End Using
                 ' Eine Zelle nach Rechts gehen
                 VCurrentSelection.MoveRight(Unit:=12)
 
@@ -212,8 +214,10 @@ Namespace WordDocument
 
                 ' Now the picture itself:
                 VCurrentSelection.Style = myParameters.StyleImageDescription
-                My.Computer.Clipboard.SetImage(System.Drawing.Image.FromStream(scaledImageStream))
-                VCurrentSelection.Paste()
+                Using picture As System.Drawing.Image = System.Drawing.Image.FromStream(scaledImageStream)
+                    My.Computer.Clipboard.SetImage(picture)
+                    VCurrentSelection.Paste()
+                End Using
             End If ' Ist Bild links platziert?
 
             ' Am Ende Selection freigeben:
