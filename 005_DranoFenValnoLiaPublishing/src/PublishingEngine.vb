@@ -275,6 +275,17 @@ Public Class PublishingEngine
         ' empty or the run was aborted.
         Me.myIsRunning = pending
     End Sub
+    ''' <summary>
+    ''' Raises Finishing and starts the publisher's final step with the current aborted flag.
+    ''' </summary>
+    Private Sub StartFinishing()
+        ' Set before Finishing is raised so that handlers already see IsFinishing as True.
+        Me.myIsFinishing = True
+        OnFinishing()
+
+        ' Step to synchronuous finish
+        Me.FinishWorker.RunWorkerAsync(New FinishWorkerParameters(Me.myPublisher, Me.myItems, Me.myAborted))
+    End Sub
 #End Region
 
 #Region "Prepare methods"
@@ -318,11 +329,7 @@ Public Class PublishingEngine
 
             ' With nothing to publish, or after an abort during preparation, no worker was
             ' started, so no completion handler will start the finish stage.
-            If Not Me.myIsRunning Then
-                Me.myIsFinishing = True
-                OnFinishing()
-                Me.FinishWorker.RunWorkerAsync(New FinishWorkerParameters(Me.myPublisher, Me.myItems, Me.myAborted))
-            End If
+            If Not Me.myIsRunning Then Me.StartFinishing()
 
         Else
 
@@ -330,12 +337,7 @@ Public Class PublishingEngine
             ' the aborted flag set.
             Me.myGeneralError = DirectCast(e.Result, Exception)
             Me.myAborted = True
-
-            ' Set before Finishing is raised so that handlers already see IsFinishing as True.
-            Me.myIsFinishing = True
-            OnFinishing()
-
-            Me.FinishWorker.RunWorkerAsync(New FinishWorkerParameters(Me.myPublisher, Me.myItems, Me.myAborted))
+            Me.StartFinishing()
 
         End If
 
@@ -565,11 +567,7 @@ Public Class PublishingEngine
         If (Me.myFinishedItems = Me.myItems.Count) Or (Not Me.myIsRunning) Then
 
             ' Call back finish event if the last image finished
-            Me.myIsFinishing = True
-            OnFinishing()
-
-            ' Step to synchronuous finish
-            Me.FinishWorker.RunWorkerAsync(New FinishWorkerParameters(Me.myPublisher, Me.myItems, Me.myAborted))
+            Me.StartFinishing()
 
         End If
 
