@@ -23,19 +23,17 @@ Public Class ProjectSpellchecker
 	Public Sub New(
 	  ByVal checker As ISpellchecker,
 	  ByVal commands As CommandHistory)
-		MyBase.New
-
-		If ((checker Is Nothing)) Then
+		If checker Is Nothing Then
 			Throw New ArgumentNullException("checker")
 		End If
 
-		If ((commands Is Nothing)) Then
+		If commands Is Nothing Then
 			Throw New ArgumentNullException("commands")
 		End If
 
 		myChecker = checker
 		myCommands = commands
-	End Sub 'New
+	End Sub
 
 
 	'''<summary>
@@ -62,12 +60,12 @@ Public Class ProjectSpellchecker
 	ByVal propertyName As String)
 		Dim correctedText As String = String.Empty
 
-		If (myParentForm IsNot Nothing) Then
+		If myParentForm IsNot Nothing Then
 			' Repaints pending areas of the parent form before each check.
 			myParentForm.Update()
 		End If
 
-		If ((uncorrectedText.Trim.Length > 0) And (Not isAborted)) Then
+		If uncorrectedText.Trim.Length > 0 And Not isAborted Then
 			Select Case myChecker.CheckSpelling(uncorrectedText, correctedText)
 				Case ISpellchecker.CheckResult.Corrected
 					' This only records the correction; the property changes when the chained
@@ -80,7 +78,7 @@ Public Class ProjectSpellchecker
 					isAborted = True
 			End Select
 		End If
-	End Sub 'CheckSpelling
+	End Sub
 
 
 	Private Sub CheckSpelling(
@@ -88,7 +86,7 @@ Public Class ProjectSpellchecker
 	ByVal target As DescribedObject)
 		CheckSpelling(spellCommand, target.Title, target, "Title")
 		CheckSpelling(spellCommand, target.Description, target, "Description")
-	End Sub 'CheckSpelling
+	End Sub
 
 
 	Public Function CheckSpelling() As Boolean
@@ -100,23 +98,23 @@ Public Class ProjectSpellchecker
 		CheckSpelling(spellChangeCommand, myCommands.Project)
 
 		For Each source As ImageSourceBase In myCommands.Project.ImageSources
-			If (isAborted) Then Exit For
+			If isAborted Then Exit For
 			Dim img As ImageInfo
 			For Each img In source.GetAllImages
-				If (isAborted) Then Exit For
+				If isAborted Then Exit For
 				CheckSpelling(spellChangeCommand, img)
 			Next
 		Next
 
 		' Keeps an empty command out of the history when nothing was corrected.
-		If (spellChangeCommand.Subcommands.Count > 0) Then
+		If spellChangeCommand.Subcommands.Count > 0 Then
 			myCommands.Execute(spellChangeCommand)
 		End If
 
 		' Corrections accepted before an abort are still applied; False only signals the
 		' abort.
 		Return Not isAborted
-	End Function 'CheckSpelling
+	End Function
 
 
 	Private myChecker As ISpellchecker
@@ -125,4 +123,4 @@ Public Class ProjectSpellchecker
 	Private isAborted As Boolean
 
 
-End Class 'ProjectSpellchecker
+End Class
