@@ -10,16 +10,16 @@ Public Class GoToImageNumberDialog
     ''' <summary>Zeigt das Dialogfenster und gibt die ausgewählte Bildnummer zurück</summary>
     ''' <param name="imageCount">Anzahl der verfügbaren Bilder</param>
     ''' <returns>Bildindex entsprechend der Nummer, die ausgewählt wurde. -1, wenn der Benutzer den Dialog ohne Auswahl geschlossen hat.</returns>
-    Public Overloads Shared Function GetImageNumber(ByVal imageCount As Integer) As Integer
+    Public Shared Function GetImageNumber(ByVal imageCount As Integer) As Integer
 
         ' A count of zero or less skips the dialog and returns -1.
         If imageCount > 0 Then
-            Using goToImageNumberDialog As New GoToImageNumberDialog
+            Using dialog As New GoToImageNumberDialog
                 ' The designer sets Minimum to 1, so input stays within 1 to imageCount.
-                goToImageNumberDialog.CImageNumber.Maximum = imageCount
-                If goToImageNumberDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                dialog.CImageNumber.Maximum = imageCount
+                If dialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     ' Shown numbers are 1-based, so number 1 yields index 0.
-                    Return goToImageNumberDialog.CImageNumber.IntegerValue - 1
+                    Return dialog.CImageNumber.IntegerValue - 1
                 End If
             End Using
         End If
