@@ -1,11 +1,13 @@
+Imports DranoFen.ValnoLia.ObjectModel
+
 Public Class OptionDialog
 
     Private Sub CResetLimits_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CResetLimits.Click
         ' Set through the bound boxes, which write them into the settings at once: under Mono the
         ' boxes do not follow a change made to the settings themselves.
-        CLimitsMaxPublishedWidth.IntegerValue = 800
-        CLimitsMaxPublishedHeight.IntegerValue = 800
-        CLimitsMaxPublishedSizeInKB.IntegerValue = 80
+        CLimitsMaxPublishedWidth.IntegerValue = PictureLimit.FTCommunityMaxPublishedWidth
+        CLimitsMaxPublishedHeight.IntegerValue = PictureLimit.FTCommunityMaxPublishedHeight
+        CLimitsMaxPublishedSizeInKB.IntegerValue = PictureLimit.FTCommunityMaxPublishedSizeInKB
     End Sub
 
     Private Sub COK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles COK.Click
