@@ -51,15 +51,15 @@ Public Class ImageListControl
         ''' True only when new controls were created.
         ''' </summary>
         Public Function EnsureControls(ByVal parent As Control, ByVal width As Integer) As Boolean
-            Dim controlEnsured As Boolean = Nothing
+            Dim controlEnsured As Boolean
             If parent.ClientRectangle.Height > 0 OrElse myControls.Count = 0 Then
                 For Each Ctrl As ControlType In myControls
                     Ctrl.Width = width
                 Next
                 ' A fresh instance serves as the height measure, so every control is assumed to
                 ' have the default height of ControlType.
-                Dim FirstControl As New ControlType
-                Dim OverallHeight As Integer = myControls.Count * FirstControl.Height
+                Dim MeasureControl As New ControlType
+                Dim OverallHeight As Integer = myControls.Count * MeasureControl.Height
                 While OverallHeight < parent.ClientRectangle.Height Or myControls.Count = 0
                     Dim Ctrl As ControlType = CreateControl()
                     controlEnsured = True
@@ -74,7 +74,7 @@ Public Class ImageListControl
                     AddHandler Ctrl.WasFocused, AddressOf EnterHandler
                     parent.Controls.Add(Ctrl)
                     myControls.Add(Ctrl)
-                    OverallHeight += FirstControl.Height
+                    OverallHeight += MeasureControl.Height
                 End While
             End If
             Return controlEnsured
@@ -99,8 +99,7 @@ Public Class ImageListControl
         ''' </summary>
         Public Sub HideUnusedControls()
             For I As Integer = myLastReservedIndex + 1 To myControls.Count - 1
-                Dim Ctrl As ControlType = myControls(I)
-                Ctrl.Visible = False
+                myControls(I).Visible = False
             Next
         End Sub
 
@@ -109,8 +108,7 @@ Public Class ImageListControl
         ''' </summary>
         Public ReadOnly Property ControlHeight() As Integer
             Get
-                Dim Ctrl As ControlType = FirstControl
-                Return Ctrl.Height
+                Return FirstControl.Height
             End Get
         End Property
 
@@ -203,7 +201,6 @@ Public Class ImageListControl
         Private Sub ControlIsExpandedChangedEventHandler(ByVal sender As Object, ByVal e As EventArgs)
             Dim HeaderControl As ImageSourceHeaderControl = CType(sender, ImageSourceHeaderControl)
             OnIsExpandedChanged(New ImageSourceHeaderExpandedChangedEventArgs(HeaderControl.Source))
-            HeaderControl = Nothing
         End Sub
 
         Protected Overrides Function CreateControl() As ImageSourceHeaderControl
@@ -220,8 +217,6 @@ Public Class ImageListControl
     Private myCommands As CommandHistory
     Private myScrollableMembers As New List(Of ScrollableMemberBase)
     Private myFirstVisibleMemberIndex As Integer
-
-    Private myOldSourceCount As Integer
 
     Private Sub RemoveRelations()
         If Not myCommands Is Nothing Then
@@ -256,17 +251,17 @@ Public Class ImageListControl
     ''' leave the tab order.
     ''' </summary>
     Private Sub SetTabOrder()
-        Dim Controls As New List(Of Control)
+        Dim VisibleControls As New List(Of Control)
         For Each Control As Control In CPanel.Controls
             If Control.Visible Then
-                Controls.Add(Control)
+                VisibleControls.Add(Control)
             Else
                 Control.TabStop = False
             End If
         Next
-        Controls.Sort(New TopComparer)
+        VisibleControls.Sort(New TopComparer)
         Dim CurrentTabIndex As Integer = 100
-        For Each Control As Control In Controls
+        For Each Control As Control In VisibleControls
             CurrentTabIndex += 1
             Control.TabStop = True
             Control.TabIndex = CurrentTabIndex
@@ -355,14 +350,13 @@ Public Class ImageListControl
                     ' Controls are laid out from the first visible member downward until the
                     ' client height is filled. Members beyond that get no control.
                     If I >= myFirstVisibleMemberIndex And verticalPosition < ClientHeight() Then
-                        Dim ImageSource As ImageSourceHeaderControl = myImageSourceHeaderManager.ReserveControl
-                        ImageSource.Commands = myCommands
-                        ImageSource.Top = verticalPosition
-                        ImageSource.Visible = True
-                        ImageSource.Source = ssm.Source
-                        ImageSource.IsContinued = ssm.IsContinued
-                        verticalPosition += ImageSource.Height
-                        ImageSource = Nothing
+                        Dim HeaderControl As ImageSourceHeaderControl = myImageSourceHeaderManager.ReserveControl
+                        HeaderControl.Commands = myCommands
+                        HeaderControl.Top = verticalPosition
+                        HeaderControl.Visible = True
+                        HeaderControl.Source = ssm.Source
+                        HeaderControl.IsContinued = ssm.IsContinued
+                        verticalPosition += HeaderControl.Height
                     End If
                     ' Image members after a header inherit that source's expanded state. Collapsed
                     ' ones are marked not visible and take no position in result.
@@ -386,7 +380,6 @@ Public Class ImageListControl
                             ImageInfoControl.TopBar = (I > 0) AndAlso (TypeOf myScrollableMembers(I - 1) Is ScrollableImageInfoMember)
                             ImageInfoControl.BottomBar = (I < myScrollableMembers.Count - 1) AndAlso (TypeOf myScrollableMembers(I + 1) Is ScrollableImageInfoMember)
                             verticalPosition += ImageInfoControl.Height
-                            ImageInfoControl = Nothing
                         End If
                         result += 1
                     End If
@@ -413,18 +406,16 @@ Public Class ImageListControl
             ' The member list is flat: a header member, then the run of images from that source. A
             ' source already seen in an earlier run gets another header with IsContinued set.
             myScrollableMembers.Clear()
-            Dim imagesBefore As Integer = 0
-            Dim sources As ImageSourceBase = Nothing
+            Dim currentSource As ImageSourceBase = Nothing
 
             Dim SortedImages() As SortedImageInfo = myCommands.Project.ImageSources.GetSortedImages(False)
 
             For Each OneImage As SortedImageInfo In SortedImages
-                If OneImage.Source IsNot sources Then
-                    sources = OneImage.Source
-                    myScrollableMembers.Add(New ScrollableImageSourceMember(sources, added.Contains(OneImage.Source), myImageSourceHeaderManager.ControlHeight))
+                If OneImage.Source IsNot currentSource Then
+                    currentSource = OneImage.Source
+                    myScrollableMembers.Add(New ScrollableImageSourceMember(currentSource, added.Contains(OneImage.Source), myImageSourceHeaderManager.ControlHeight))
                     If Not added.Contains(OneImage.Source) Then
-                        added.Add(sources, sources)
-                        imagesBefore += 1
+                        added.Add(currentSource, currentSource)
                     End If
                 End If
                 myScrollableMembers.Add(New ScrollableImageInfoMember(OneImage.Image, myImageInfoManager.ControlHeight))
@@ -438,8 +429,6 @@ Public Class ImageListControl
 
             ' With Nothing, EnsureVisible picks the first image of the first expanded source.
             EnsureVisible(focusImage)
-
-            myOldSourceCount = (myCommands.Project.ImageSources.Count)
 
         End If
 
@@ -460,7 +449,6 @@ Public Class ImageListControl
             ThumbnailGenerator.Instance.ClearRequests()
             myCommands = value
             myFirstVisibleMemberIndex = 0
-            myOldSourceCount = 0
             If Not myCommands Is Nothing Then
                 myImageInfoManager.Commands = myCommands
                 AddRelations()
@@ -497,7 +485,7 @@ Public Class ImageListControl
     Private Sub ImageListControl_DragDrop(ByVal sender As Object, ByVal e As DragEventArgs) Handles Me.DragDrop
         If IsValidForDragDrop(e.Data) Then
             e.Effect = DragDropEffects.Copy
-            CType(myCommands, CommandHistory).Execute(New Commands.AddImagesViaDragDrop(CType(e.Data.GetData(DataFormats.FileDrop), String())))
+            myCommands.Execute(New Commands.AddImagesViaDragDrop(CType(e.Data.GetData(DataFormats.FileDrop), String())))
         End If
     End Sub
 
@@ -822,7 +810,6 @@ Public Class ImageListControl
                 Return myImageInfo
             End Get
         End Property
-        Private myVisible As Boolean
 
     End Class
 
@@ -884,19 +871,17 @@ Public Class ImageListControl
         Else
             ControlWithImage.FocusTitle()
         End If
-        ControlWithImage = Nothing
     End Sub
 
     Public Sub GoToImageNumber(ByVal imageNumber As Integer)
         ' imageNumber is a zero-based index into the sorted images, whereas the ImageNumber set in
         ' RealizeItems starts at 1.
-        Dim SoredImageInfo As SortedImageInfo = myCommands.Project.ImageSources.GetSortedImages(False)(imageNumber)
-        If Not SoredImageInfo.Source.IsExpanded Then
-            SoredImageInfo.Source.IsExpanded = True
+        Dim SortedImage As SortedImageInfo = myCommands.Project.ImageSources.GetSortedImages(False)(imageNumber)
+        If Not SortedImage.Source.IsExpanded Then
+            SortedImage.Source.IsExpanded = True
             RealizeItems()
         End If
-        EnsureVisible(SoredImageInfo.Image)
-        SoredImageInfo = Nothing
+        EnsureVisible(SortedImage.Image)
     End Sub
 
 End Class
