@@ -613,8 +613,7 @@ Public Class ImageCutter
         ' The preview area leaves an 8-pixel border on every side, hence the 16. OnPaint draws the
         ' preview at (8, 8), and every conversion between screen and image subtracts the same 8.
         Dim previewHeight As Integer = Me.Height - 16
-        If ((previewWidth < 1) _
-                    Or (previewHeight < 1)) Then
+        If previewWidth < 1 Or previewHeight < 1 Then
 
             ' Testen, ob das Steuerelement zu klein für die Vorschau ist. Falls ja keine Vorschau anzeigen.
             previewImage = Nothing
@@ -630,20 +629,18 @@ Public Class ImageCutter
         ' 2.5, so the scale is 500 / 2000 = 0.25 and the preview is 500 x 250. scaleFactor must be
         ' set before the frame and handles are computed, since they read it. Render is given a
         ' clone, never originalImage itself.
-        If ((originalWidth <= previewWidth) _
-                    And (originalHeight <= previewHeight)) Then
+        If originalWidth <= previewWidth And originalHeight <= previewHeight Then
 
             ' Das Bild passt sowohl in die Höhe als auch in die Breite (gegebenenfalls mit Rand).
             ' Benutze eine 1:1 Skala.
             scaleFactor = 1
-        ElseIf (((CType(originalWidth, Double) / CType(previewWidth, Double)) _
-                    < (CType(originalHeight, Double) / CType(previewHeight, Double)))) Then
+        ElseIf originalWidth / previewWidth < originalHeight / previewHeight Then
 
             ' Wenn das Bild im Verhältnis höher als breit ist, dann bestimme die Skala über die Höhe.
-            scaleFactor = (CType(previewHeight, Double) / CType(originalHeight, Double))
+            scaleFactor = previewHeight / originalHeight
         Else
             ' Sonst bestimme die Skala über die Breite.
-            scaleFactor = (CType(previewWidth, Double) / CType(originalWidth, Double))
+            scaleFactor = previewWidth / originalWidth
         End If
 
         ' Benutzt Rendern um die gespeicherte Bildübereinstimmung zurückzugeben.
