@@ -29,9 +29,9 @@ Public Class DescribedObjectControl
 	Private myTarget As DescribedObject
 	Private myRecorders As New List(Of IPropertyRecorderCommon)
 	Private Sub ReleaseBindings()
-		For Each myRec As IPropertyRecorderCommon In myRecorders
-			myRec.ReleaseBindings()
-		Next myRec
+		For Each recorder As IPropertyRecorderCommon In myRecorders
+			recorder.ReleaseBindings()
+		Next recorder
 		' Emptying the list keeps a later CreateBindings from binding any control twice.
 		myRecorders.Clear()
 	End Sub

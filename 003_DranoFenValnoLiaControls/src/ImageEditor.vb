@@ -1,4 +1,3 @@
-Imports System.Resources
 Imports DranoFen.ValnoLia.ObjectModel
 
 Public Class ImageEditor
@@ -61,10 +60,10 @@ Public Class ImageEditor
 
     Private Sub UpdateClippedSize()
 
-        Dim Size As Size = CImageCutter.ClippedImageSize
+        Dim clippedSize As Size = CImageCutter.ClippedImageSize
         ' N0 uses the current culture's group separator, so 1024 by 768 shows as "1,024 x 768
         ' Pixel" in English and "1.024 x 768 Pixel" in German.
-        CClippedSize.Text = String.Format("{0:N0} x {1:N0} Pixel", Size.Width, Size.Height)
+        CClippedSize.Text = String.Format("{0:N0} x {1:N0} Pixel", clippedSize.Width, clippedSize.Height)
 
     End Sub
 

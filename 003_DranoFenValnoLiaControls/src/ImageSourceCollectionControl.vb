@@ -47,13 +47,13 @@ Public Class ImageSourceCollectionControl
     End Sub
 
     Private Sub MoveCurrentImage(ByVal direction As ChangeImageOrder.MoveDirection)
-        Dim i As ImageInfo = Me.CImageListControl.CurrentImage
+        Dim image As ImageInfo = Me.CImageListControl.CurrentImage
         ' This needs Commands to be set, since the move goes through the history so it can be
         ' undone.
-        myCommands.Execute(New ChangeImageOrder(i, direction))
+        myCommands.Execute(New ChangeImageOrder(image, direction))
         ' The moved image is selected again so the selection follows it, without focusing the
         ' description.
-        CImageListControl.SelectImage(i, False)
+        CImageListControl.SelectImage(image, False)
     End Sub
 
 #End Region
