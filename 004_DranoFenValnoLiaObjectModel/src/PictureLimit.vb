@@ -72,8 +72,8 @@ Public Class PictureLimit
   End Sub
 
 
-  Private myMaxPublishedWidth As Integer = 800
-  Private myMaxPublishedHeight As Integer = 800
+  Private myMaxPublishedWidth As Integer = FTCommunityMaxPublishedWidth
+  Private myMaxPublishedHeight As Integer = FTCommunityMaxPublishedHeight
   Private myMaxPublishedSizeInKB As Integer = FTCommunityMaxPublishedSizeInKB
 
   Public Property MaxPublishedWidth() As Integer
@@ -92,7 +92,7 @@ Public Class PictureLimit
       Return myMaxPublishedHeight
     End Get
     Set(ByVal value As Integer)
-      If Store(value, AbsoluteMaxPublishedWidth, "MaxPublishedHeight", myMaxPublishedHeight) Then
+      If Store(value, AbsoluteMaxPublishedHeight, "MaxPublishedHeight", myMaxPublishedHeight) Then
         OnMaxPublishedHeightChanged()
       End If
     End Set
