@@ -466,8 +466,7 @@ Public Class ImageInfo
     Public Function LoadImage() As Bitmap
         ' A Bitmap built from a file name keeps that file locked until it is disposed. It throws
         ' for missing or unsupported files.
-        Dim rawImage As New Bitmap(myFileName)
-        Return rawImage
+        Return New Bitmap(myFileName)
     End Function
 
 

@@ -78,9 +78,9 @@ Public Class ImageScaler
     ''' Returns Nothing when no installed encoder reports image/jpeg.
     ''' </summary>
     Private Shared Function GetJpegCodecInfo() As ImageCodecInfo
-        For Each i As ImageCodecInfo In ImageCodecInfo.GetImageEncoders
-            If i.MimeType = "image/jpeg" Then
-                Return i
+        For Each codec As ImageCodecInfo In ImageCodecInfo.GetImageEncoders
+            If codec.MimeType = "image/jpeg" Then
+                Return codec
             End If
         Next
 

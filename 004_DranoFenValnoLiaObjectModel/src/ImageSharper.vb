@@ -74,9 +74,9 @@ Public Module ImageSharper
     Private Function ArraySum(ByVal array As Integer()()) As Integer
         Dim result As Integer = 0
 
-        For Each i As Integer() In array
-            For Each j As Integer In i
-                result += j
+        For Each row As Integer() In array
+            For Each weight As Integer In row
+                result += weight
             Next
         Next
 
@@ -97,9 +97,9 @@ Public Module ImageSharper
         maxValue = 0
         sum = 0
 
-        For Each i As Integer() In weights
-            For Each j As Integer In i
-                absValue = Math.Abs(j)
+        For Each row As Integer() In weights
+            For Each weight As Integer In row
+                absValue = Math.Abs(weight)
                 maxValue = Math.Max(maxValue, absValue)
                 sum += absValue
             Next
@@ -116,12 +116,12 @@ Public Module ImageSharper
         Loop
         bitOffset = 15 - bitOffset
 
-        For Each i As Integer() In weights
-            For j As Integer = 0 To i.Length - 1
+        For Each row As Integer() In weights
+            For j As Integer = 0 To row.Length - 1
                 If bitOffset < 0 Then
-                    i(j) >>= (0 - bitOffset)
+                    row(j) >>= (0 - bitOffset)
                 ElseIf bitOffset > 0 Then
-                    i(j) <<= bitOffset
+                    row(j) <<= bitOffset
                 End If
             Next
         Next
@@ -262,9 +262,9 @@ Public Module ImageSharper
                             End If
                         Next
 
-                        For Each i As Thread In threads
-                            If i Is Nothing = False Then
-                                i.Join()
+                        For Each worker As Thread In threads
+                            If worker IsNot Nothing Then
+                                worker.Join()
                             End If
                         Next
                     Else

@@ -67,7 +67,7 @@ Public Class ImageSourceCollection
   ''' Otherwise the cached statistics are dropped and listeners told.
   ''' </summary>
   Public Sub OnStatisticsChanged() Implements IStatisticsProvider.OnStatisticsChanged
-    If myRecordOnlyOnStaticsChanged Then
+    If myRecordOnlyOnStatisticsChanged Then
       myRaiseStatisticsChangedDeferred = True
     Else
       myStatistics = Nothing
@@ -144,7 +144,7 @@ Public Class ImageSourceCollection
 
   End Structure
 
-  Private myRecordOnlyOnStaticsChanged As Boolean
+  Private myRecordOnlyOnStatisticsChanged As Boolean
   Private myRaiseStatisticsChangedDeferred As Boolean
   Private myRaisingStatisticsChangedDeferred As Boolean
 
@@ -161,10 +161,10 @@ Public Class ImageSourceCollection
 
     For Each source As ImageSourceBase In Me
       For Each image As ImageInfo In source.GetAllImages
-        Dim r As SortImageInfo
-        r.Info = New SortedImageInfo(source, image)
-        r.OriginalIndex = index
-        orderedImages.Add(r)
+        Dim entry As SortImageInfo
+        entry.Info = New SortedImageInfo(source, image)
+        entry.OriginalIndex = index
+        orderedImages.Add(entry)
         index += 1
         ' Must match the filter used when filling the result, or the array is sized wrong.
         If image.Publish Or Not publishedOnly Then
@@ -179,13 +179,13 @@ Public Class ImageSourceCollection
     ' raised at most once. A listener that sorts again while the event is raised only records
     ' its changes, which the next call raises: while an image sits in two sources for a moment,
     ' as when a folder is converted, every renumbering changes it.
-    myRecordOnlyOnStaticsChanged = True
+    myRecordOnlyOnStatisticsChanged = True
     index = 0
     For Each item As SortImageInfo In orderedImages
       item.Info.Image.PublishingOrder = index
       index += 1
     Next
-    myRecordOnlyOnStaticsChanged = False
+    myRecordOnlyOnStatisticsChanged = False
     If myRaiseStatisticsChangedDeferred AndAlso Not myRaisingStatisticsChangedDeferred Then
       myRaiseStatisticsChangedDeferred = False
       myRaisingStatisticsChangedDeferred = True

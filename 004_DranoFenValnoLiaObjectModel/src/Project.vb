@@ -121,10 +121,10 @@ Public Class Project
         ' Visits every image of every source, and it runs on each list change and each default
         ' change.
         For Each imageSource In Me.myImageSources
-            For Each information As ImageInfo In imageSource.GetAllImages
-                PropagateDefault(Me.Constructor, information.Constructor)
-                PropagateDefault(Me.Photographer, information.Photographer)
-                PropagateDefault(Me.Limits, information.Limits)
+            For Each image As ImageInfo In imageSource.GetAllImages
+                PropagateDefault(Me.Constructor, image.Constructor)
+                PropagateDefault(Me.Photographer, image.Photographer)
+                PropagateDefault(Me.Limits, image.Limits)
             Next
         Next
     End Sub
@@ -140,11 +140,11 @@ Public Class Project
                 ' A DTD in the file makes reading fail with an XmlException.
                 reader.DtdProcessing = DtdProcessing.Prohibit
                 Dim serializer As New XmlSerializer(GetType(Project))
-                Dim myProject As Project = CType(serializer.Deserialize(reader), Project)
+                Dim loadedProject As Project = CType(serializer.Deserialize(reader), Project)
                 ' DefaultValueSource links are not stored in XML, so they are rebuilt after
                 ' loading.
-                myProject.PropagateDefaultsToImages()
-                Return myProject
+                loadedProject.PropagateDefaultsToImages()
+                Return loadedProject
             End Using
         End Using
     End Function

@@ -19,10 +19,10 @@ Namespace Commands
         ' Folders are walked back to front. Later folders' subcommands run first, so inserts never
         ' shift the indexes recorded for earlier folders.
         For idx As Integer = .Count - 1 To 0 Step -1
-          Dim fis As ImageSourceBase = .Item(idx)
-          If TypeOf (fis) Is FolderImageSource Then
+          Dim source As ImageSourceBase = .Item(idx)
+          If TypeOf source Is FolderImageSource Then
             Dim extendIdx As Integer = 1
-            For Each image As ImageInfo In fis.GetAllImages()
+            For Each image As ImageInfo In source.GetAllImages()
               addFileCommand = New AddFile( _
                   New FileImageSource(image), False, False)
               ' Files go right after their folder, in folder order. A folder at 1 with two images
@@ -33,10 +33,10 @@ Namespace Commands
             Next
             ' The folder is removed only after its files are inserted, so its index holds while
             ' inserting. Subcommands stay silent, and this class raises one notification itself.
-            Subcommands.Add(New RemoveImageSource(fis, False, False))
+            Subcommands.Add(New RemoveImageSource(source, False, False))
             ' Because of the backward walk, this ends as the first image of the front-most folder.
             ' It stays Nothing if there are no folders.
-            myFirstChangedImage = fis.FirstImage
+            myFirstChangedImage = source.FirstImage
           End If
         Next
       End With

@@ -23,20 +23,19 @@ Namespace Commands
             If Me.determineSubcommands Then
                 Me.determineSubcommands = False
 
-                Dim index As Integer = 0
-                For Each i As ImageSourceBase In proj.ImageSources
+                For Each source As ImageSourceBase In proj.ImageSources
 
                     Dim remove As Boolean
-                    If i.IsContainer Then
+                    If source.IsContainer Then
                         ' A container goes only if every image in it meets the condition, and one
                         ' with no images is removed too. Its matching images still get their own
                         ' RemoveImageInfo first.
                         remove = True
 
-                        For Each j As ImageInfo In i.GetAllImages
-                            If Me.RemoveConditionMet(j) Then
+                        For Each image As ImageInfo In source.GetAllImages
+                            If Me.RemoveConditionMet(image) Then
                                 ' Containers must be FolderImageSource, or DirectCast throws.
-                                MyBase.Subcommands.Add(New RemoveImageInfo(DirectCast(i, FolderImageSource), j))
+                                MyBase.Subcommands.Add(New RemoveImageInfo(DirectCast(source, FolderImageSource), image))
                                 Me.myRemovedImageInfos += 1
                             Else
                                 remove = False
@@ -46,15 +45,13 @@ Namespace Commands
                     Else
                         ' A non-container is judged by its first image, so it must have at least
                         ' one.
-                        remove = Me.RemoveConditionMet(i.GetAllImages(0))
+                        remove = Me.RemoveConditionMet(source.GetAllImages(0))
                     End If
 
                     If remove Then
-                        MyBase.Subcommands.Add(New RemoveImageSource(i))
+                        MyBase.Subcommands.Add(New RemoveImageSource(source))
                         Me.myRemovedImageSources += 1
                     End If
-
-                    index += 1
                 Next
             End If
         End Sub

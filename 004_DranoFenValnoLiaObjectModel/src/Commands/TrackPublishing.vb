@@ -45,8 +45,8 @@ Namespace Commands
             ' entries, in their saved order.
             With MyBase.Project.PublisherSettings
                 .Clear()
-                For Each i As PublisherSetting In Me.savedSettings
-                    .Add(i)
+                For Each setting As PublisherSetting In Me.savedSettings
+                    .Add(setting)
                 Next
             End With
         End Sub

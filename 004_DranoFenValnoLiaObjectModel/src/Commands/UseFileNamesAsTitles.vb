@@ -18,13 +18,13 @@ Namespace Commands
             If MyBase.Subcommands.Count = 0 Then
                 Me.myChangedTitles = 0
 
-                For Each i As ImageSourceBase In MyBase.Project.ImageSources
-                    For Each j As ImageInfo In i.GetAllImages
+                For Each source As ImageSourceBase In MyBase.Project.ImageSources
+                    For Each image As ImageInfo In source.GetAllImages
                         ' Only blank or whitespace-only titles change. For example,
                         ' "C:\Fotos\IMG_0012.jpg" gives the title "IMG_0012".
-                        If j.Title.Trim.Length = 0 Then
+                        If image.Title.Trim.Length = 0 Then
                             MyBase.Subcommands.Add(New ChangePropertyCommand(Of String) _
-                                (j, "Title", Path.GetFileNameWithoutExtension(j.FileName)))
+                                (image, "Title", Path.GetFileNameWithoutExtension(image.FileName)))
                             Me.myChangedTitles += 1
                         End If
                     Next
