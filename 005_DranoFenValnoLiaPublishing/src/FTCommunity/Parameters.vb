@@ -40,13 +40,13 @@ Namespace FTCommunity
         Public Overrides ReadOnly Property AbsoluteMaximumWidthInPixel() As Integer
             Get
                 ' These limits also appear in the text built by Description.
-                Return 800
+                Return PictureLimit.FTCommunityMaxPublishedWidth
             End Get
         End Property
 
         Public Overrides ReadOnly Property AbsoluteMaximumHeightInPixel() As Integer
             Get
-                Return 800
+                Return PictureLimit.FTCommunityMaxPublishedHeight
             End Get
         End Property
 
@@ -88,7 +88,7 @@ Namespace FTCommunity
                 ' Equality is tested first, so assigning the current value never throws and raises
                 ' no event.
                 If Value <> myCategoryId Then
-                    If Value < -1 Then
+                    If Value < UndefinedCategoryId Then
                         Throw New ArgumentOutOfRangeException(CategoryIdName, "CategoryId must not be smaller than -1.")
                     End If
                     myCategoryId = Value

@@ -91,7 +91,7 @@ Public Class ParametersControl
             ' the tree keeps the step blocked until the user picks a category. The subcategory is
             ' optional and not checked.
             Me.CanGoForward = ( _
-             (.CategoryId <> -1) AndAlso _
+             (.CategoryId <> Parameters.UndefinedCategoryId) AndAlso _
              ( _
                (Not CCategory.SelectedNode Is Nothing) AndAlso _
                (DirectCast(CCategory.SelectedNode, CategoryTreeNode).Category.Id = .CategoryId) AndAlso _
@@ -152,7 +152,7 @@ Public Class ParametersControl
         End If
     End Sub
 
-    Private Sub FTCommunityPublisherParametersControl_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub ParametersControl_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ' Reset to the default cursor in both outcomes of RunWorkerCompleted.
         Me.Cursor = Cursors.AppStarting
         CBackgroundWorker.RunWorkerAsync()
@@ -198,7 +198,7 @@ Public Class ParametersControl
             PopulateCategories(DirectCast(e.Result, CategoryCollection), Nothing)
             CCategory.EndUpdate()
             ' -1 means no category was used before.
-            If myPublisher.Parameters.CategoryId <> -1 Then
+            If myPublisher.Parameters.CategoryId <> Parameters.UndefinedCategoryId Then
                 ' Zuletzt verwendete Kategorie auswählen
                 Dim node As TreeNode = FindNodeByCategoryId(myPublisher.Parameters.CategoryId)
                 If node Is Nothing Then

@@ -61,12 +61,12 @@ Public Class FileNamesDialog
     End Sub
 
     Private Sub CSetDefaults_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CSetDefaults.Click
-        CCssFilePrefix.Text = "style"
-        CIndexFilePrefix.Text = "index"
-        CPageFilePrefix.Text = "page"
+        CCssFilePrefix.Text = Parameters.DefaultCssFilePrefix
+        CIndexFilePrefix.Text = Parameters.DefaultIndexFilePrefix
+        CPageFilePrefix.Text = Parameters.DefaultPageFilePrefix
         ' Defaults only fill the controls. They are saved on OK.
-        CHtmlFileSuffix.SelectedIndex = 0
-        CImageFilePrefix.Text = "pic"
+        CHtmlFileSuffix.SelectedIndex = CInt(Parameters.DefaultHtmlFileSuffix)
+        CImageFilePrefix.Text = Parameters.DefaultImageFilePrefix
     End Sub
 
     Private Sub CCssFilePrefix_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles CCssFilePrefix.KeyPress
