@@ -240,7 +240,7 @@ Public Class PublishingEngine
     ' This member represents the sum of the quality result property of all publishing items.
     Private myQualitySum As Integer
     ' This member represents the sum of the squares of the quality result property of all publishing items.
-    Private myQualitySqaresSum As Long
+    Private myQualitySquaresSum As Long
     ' This member represents the parent of the dialog, if the publisher wishes to show a dialog.
     Private myDialogParent As IWin32Window
 
@@ -361,7 +361,7 @@ Public Class PublishingEngine
         Thread.CurrentThread.Priority = ThreadPriority.BelowNormal
 
         Dim worker As BackgroundWorker = DirectCast(sender, BackgroundWorker)
-        Dim e2 = DirectCast(e.Argument, ImageWorkerParameters)
+        Dim parameters = DirectCast(e.Argument, ImageWorkerParameters)
 
         Try
 
@@ -369,15 +369,15 @@ Public Class PublishingEngine
             If Not Me.myAborted Then
                 ' Each stage change is reported with the item as user state; ProgressChanged turns
                 ' it into PublishingStateChanged on the starting thread.
-                e2.Item.State = PublishingItemState.Imaging
-                worker.ReportProgress(0, e2.Item)
+                parameters.Item.State = PublishingItemState.Imaging
+                worker.ReportProgress(0, parameters.Item)
                 ' The rendered size is the smaller of the image's own limit and the publisher's
                 ' absolute limit, e.g. limits of 2000 and 1600 pixels give 1600.
                 Try
                     ' If reaching a limit overwrite
-                    image = e2.Item.Image.Render( _
-                        Math.Min(DirectCast(e2.Item.Image, DescribedObject).Limits.MaxPublishedWidth, e2.Publisher.PublisherParameters.AbsoluteMaximumWidthInPixel), _
-                        Math.Min(DirectCast(e2.Item.Image, DescribedObject).Limits.MaxPublishedHeight, e2.Publisher.PublisherParameters.AbsoluteMaximumHeightInPixel) _
+                    image = parameters.Item.Image.Render( _
+                        Math.Min(parameters.Item.Image.Limits.MaxPublishedWidth, parameters.Publisher.PublisherParameters.AbsoluteMaximumWidthInPixel), _
+                        Math.Min(parameters.Item.Image.Limits.MaxPublishedHeight, parameters.Publisher.PublisherParameters.AbsoluteMaximumHeightInPixel) _
                     )
                 Catch
                     ' A rendering failure aborts the whole run, not just this item. Rethrowing
@@ -390,14 +390,14 @@ Public Class PublishingEngine
             If Not Me.myAborted Then
                 Try
 
-                    e2.Item.State = PublishingItemState.Compressing
-                    worker.ReportProgress(0, e2.Item)
+                    parameters.Item.State = PublishingItemState.Compressing
+                    worker.ReportProgress(0, parameters.Item)
 
                     ' Prepare scaling by reducing file size and quality step by step or completely
                     Dim scaler As New ImageScaler()
                     ' The target size is again the smaller of the image limit and the publisher
                     ' limit, e.g. 500 KB and 300 KB give 300 KB.
-                    scaler.MinimalUpperFileSizeInKB = Math.Min(DirectCast(e2.Item.Image, DescribedObject).Limits.MaxPublishedSizeInKB, e2.Publisher.PublisherParameters.AbsoluteMaximumKB)
+                    scaler.MinimalUpperFileSizeInKB = Math.Min(parameters.Item.Image.Limits.MaxPublishedSizeInKB, parameters.Publisher.PublisherParameters.AbsoluteMaximumKB)
                     ' Equal minimal and maximal upper sizes give the scaler a single target size.
                     scaler.MaximalUpperFileSizeInKB = scaler.MinimalUpperFileSizeInKB
                     ' A minimal quality of 0 lets the scaler lower the quality as far as needed to
@@ -405,7 +405,7 @@ Public Class PublishingEngine
                     scaler.MinimalQuality = 0
 
                     ' Assign scaler event broker
-                    scaler.Broker = New ScalerEventBroker(worker, e2.Item)
+                    scaler.Broker = New ScalerEventBroker(worker, parameters.Item)
 
                     ' Scale image
                     data = scaler.GetScaledPictureStream(image)
@@ -426,20 +426,20 @@ Public Class PublishingEngine
             ' With a multithreaded publisher the item is published on this worker thread.
             ' Otherwise the stream is passed on and published in the completion handler on the
             ' starting thread, one item at a time.
-            If e2.Publisher.SupportsMultithreading Then
+            If parameters.Publisher.SupportsMultithreading Then
 
                 ' If publisher supports multithreading, publish it here
 
                 If Not Me.myAborted Then
-                    e2.Item.State = PublishingItemState.Publishing
-                    worker.ReportProgress(0, e2.Item)
+                    parameters.Item.State = PublishingItemState.Publishing
+                    worker.ReportProgress(0, parameters.Item)
                 End If
 
                 If Not Me.myAborted Then
                     Try
                         ' Publish returning False aborts the run in the same way as an exception,
                         ' but leaves no exception on the item.
-                        If Not e2.Publisher.Publish(e2.Item, data, e2.TotalItems) Then Me.myAborted = True
+                        If Not parameters.Publisher.Publish(parameters.Item, data, parameters.TotalItems) Then Me.myAborted = True
                     Catch
                         Me.myAborted = True
                         Throw
@@ -453,32 +453,32 @@ Public Class PublishingEngine
                 ' An item that skipped stages because of an abort ends as Aborted; an exception
                 ' caught below overrides this with Failed.
                 If Me.myAborted Then
-                    e2.Item.State = PublishingItemState.Aborted
+                    parameters.Item.State = PublishingItemState.Aborted
                 Else
-                    e2.Item.State = PublishingItemState.Finished
+                    parameters.Item.State = PublishingItemState.Finished
                 End If
 
             Else
 
                 ' If publisher does not support multithreading, publish it later
 
-                e2.Item.State = PublishingItemState.Publishing
+                parameters.Item.State = PublishingItemState.Publishing
                 ' The stream stays open on the item; the completion handler disposes it after
                 ' publishing.
-                e2.Item.ScaledImageStream = data
+                parameters.Item.ScaledImageStream = data
 
             End If
 
         Catch ex As Exception
             ' Assigning Exception also switches the item's state to Failed.
-            e2.Item.Exception = ex
+            parameters.Item.Exception = ex
         End Try
 
         ' The final report is sent even after a failure, so listeners always see the item's last
         ' state.
-        worker.ReportProgress(100, e2.Item)
+        worker.ReportProgress(100, parameters.Item)
         ' DoWork catches its own exceptions, so the result carries the item rather than an error.
-        e.Result = e2.Item
+        e.Result = parameters.Item
 
     End Sub
     Private Sub ImageBackgroundWorker_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs)
@@ -553,7 +553,7 @@ Public Class PublishingEngine
             Me.myQualitySum += item.Quality
             ' Squares are summed as a Long; with qualities up to 100 each square is at most
             ' 10,000.
-            Me.myQualitySqaresSum += CLng(item.Quality) * CLng(item.Quality)
+            Me.myQualitySquaresSum += CLng(item.Quality) * CLng(item.Quality)
 
         End If
 
@@ -654,9 +654,9 @@ Public Class PublishingEngine
         Next
 
         ' Initialize items
-        For Each image As SortedImageInfo In project.ImageSources.GetSortedImages(True)
+        For Each sortedImage As SortedImageInfo In project.ImageSources.GetSortedImages(True)
             ' The index is the position in the sorted order, starting at 0.
-            myItems.Add(New PublishingItem(image.Image, myItems.Count))
+            myItems.Add(New PublishingItem(sortedImage.Image, myItems.Count))
         Next
 
     End Sub
@@ -790,7 +790,7 @@ Public Class PublishingEngine
             If Me.myFinishedItems = 0 Then
                 Return -1
             Else
-                Return CDbl(Me.myQualitySum) / CDbl(Me.myFinishedItems)
+                Return Me.myQualitySum / Me.myFinishedItems
             End If
         End Get
     End Property
@@ -812,7 +812,7 @@ Public Class PublishingEngine
 
             Dim n As Double = Me.myFinishedItems
             Dim s As Double = Me.myQualitySum
-            Dim q As Double = Me.myQualitySqaresSum
+            Dim q As Double = Me.myQualitySquaresSum
 
             ' Sample standard deviation from running sums: sqrt((n*q - s*s) / (n*(n-1))). For
             ' qualities 80 and 90, n=2, s=170 and q=14500, giving sqrt(100/2), about 7.07.
