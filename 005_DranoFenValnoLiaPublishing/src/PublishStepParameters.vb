@@ -71,8 +71,8 @@ Public Partial Class PublishStepParameters
         ' EnterStep, so the panel starts with the stored values. Without a service there is no
         ' panel.
         If Me.PublishingState.Publisher IsNot Nothing Then
-            Dim PI As ObjectModel.PublisherSetting = Me.PublishingState.Project.PublisherSettings.Find(Me.PublishingState.Publisher.PublisherParameters.FactoryId)
-            If PI IsNot Nothing Then Me.PublishingState.Publisher.PublisherParameters.TakeValues(PI.Parameters)
+            Dim setting As ObjectModel.PublisherSetting = Me.PublishingState.Project.PublisherSettings.Find(Me.PublishingState.Publisher.PublisherParameters.FactoryId)
+            If setting IsNot Nothing Then Me.PublishingState.Publisher.PublisherParameters.TakeValues(setting.Parameters)
 
             parameterControl.EnterStep()
         End If

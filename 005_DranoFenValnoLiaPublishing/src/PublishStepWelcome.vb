@@ -49,29 +49,29 @@ Public Class PublishStepWelcome
 
             Dim imageCount As Integer
             Dim i As Integer
-            Dim imageInfo As SortedImageInfo
-            Dim arrSort() As SortedImageInfo
-            arrSort = .Project.ImageSources.GetSortedImages(False)
+            Dim sortedImage As SortedImageInfo
+            Dim sortedImages() As SortedImageInfo
+            sortedImages = .Project.ImageSources.GetSortedImages(False)
 
-            For i = 0 To arrSort.Length - 1
-                imageInfo = arrSort(i)
+            For i = 0 To sortedImages.Length - 1
+                sortedImage = sortedImages(i)
                 ' Counted before the Publish filter so the number shown matches the image's
                 ' position in the full list.
                 imageCount += 1
 
                 ' Es werden nur die zu veröffentlichenden Bilder geprüft
-                If imageInfo.Image.Publish Then
+                If sortedImage.Image.Publish Then
 
 
                     ' Images are checked against the same title and description limits as the
                     ' project.
-                    If .Publisher.MaxTitleLength > 0 AndAlso imageInfo.Image.Title.Length > .Publisher.MaxTitleLength Then
-                        DisplayLimitError("Der Titel", imageCount, imageInfo.Image.Title.Length, .Publisher.MaxTitleLength)
+                    If .Publisher.MaxTitleLength > 0 AndAlso sortedImage.Image.Title.Length > .Publisher.MaxTitleLength Then
+                        DisplayLimitError("Der Titel", imageCount, sortedImage.Image.Title.Length, .Publisher.MaxTitleLength)
                         Return False
                     End If
 
-                    If .Publisher.MaxDescriptionLength > 0 AndAlso imageInfo.Image.Description.Length > .Publisher.MaxDescriptionLength Then
-                        DisplayLimitError("Die Beschreibung", imageCount, imageInfo.Image.Description.Length, .Publisher.MaxDescriptionLength)
+                    If .Publisher.MaxDescriptionLength > 0 AndAlso sortedImage.Image.Description.Length > .Publisher.MaxDescriptionLength Then
+                        DisplayLimitError("Die Beschreibung", imageCount, sortedImage.Image.Description.Length, .Publisher.MaxDescriptionLength)
                         Return False
                     End If
 
@@ -100,10 +100,10 @@ Public Class PublishStepWelcome
             CDescription.Text = String.Empty
             CanGoForward = False
         Else
-            Dim tempPublisherDirectoryEntry As IPublisherFactory
-            tempPublisherDirectoryEntry = CType(CPublishers.SelectedValue, IPublisherFactory)
-            Dim sb As New StringBuilder(tempPublisherDirectoryEntry.Description)
-            Dim publisherSetting As PublisherSetting = PublishingState.Project.PublisherSettings.Find(tempPublisherDirectoryEntry.Identifier)
+            Dim factory As IPublisherFactory
+            factory = CType(CPublishers.SelectedValue, IPublisherFactory)
+            Dim sb As New StringBuilder(factory.Description)
+            Dim publisherSetting As PublisherSetting = PublishingState.Project.PublisherSettings.Find(factory.Identifier)
             ' DateTime.MinValue means no attempt was recorded, so the history text is added only
             ' after a real attempt.
             If publisherSetting IsNot Nothing AndAlso publisherSetting.LastPublishingAttempt > DateTime.MinValue Then
@@ -122,7 +122,6 @@ Public Class PublishStepWelcome
                 End If
             End If
             CDescription.Text = sb.ToString
-            tempPublisherDirectoryEntry = Nothing
             CanGoForward = True
         End If
     End Sub

@@ -53,8 +53,8 @@ Public Class PublisherDirectory
     Dim index As Integer
     ' The index counts from 0 in collection order. If two factories share an id, only the first
     ' is ever found.
-    For Each pf As IPublisherFactory In myItems
-      If pf.Identifier = publisherId Then Return index
+    For Each factory As IPublisherFactory In myItems
+      If factory.Identifier = publisherId Then Return index
       index += 1
     Next
     Return -1   'not found

@@ -173,12 +173,12 @@ Namespace FTCommunity
             ' "01".
             Dim numberFormat As String = New String("0"c, items.Count.ToString.Length)
 
-            For Each i As PublishingItem In items
+            For Each item As PublishingItem In items
                 ' The counter is the 1-based position in enumeration order and is independent of
                 ' Index. Starting at 1 meets FtcImageInfo's requirement that publishingOrder be at
                 ' least 1.
                 counter = counter + 1
-                myImages.Add(New FtcImageInfo(i.Image, imagePrefix & (i.Index + 1).ToString(numberFormat) & ".jpg", counter))
+                myImages.Add(New FtcImageInfo(item.Image, imagePrefix & (item.Index + 1).ToString(numberFormat) & ".jpg", counter))
             Next
         End Sub
 

@@ -24,16 +24,16 @@ Public Class PublisherFactory
 
     Public ReadOnly Property Description() As String Implements IPublisherFactory.Description
         Get
-            Dim pp As New Parameters
+            Dim parameters As New Parameters
 
             Return String.Format("Überträgt die zu veröffentlichenden Bilder und ihre Beschreibungen auf die ft Community Website. " & _
                                  "Hinweis: Die Bilder werden auf max. {0:N0} * {1:N0} Pixel und {2:N0} KB begrenzt.{3}{3}" & _
                                  "BITTE veröffentlichen Sie nur aussagekräftige und gute Fotos. " & _
                                  "Unterbelichtete oder zu unscharfe Fotos werden nicht freigeschaltet. " & _
                                  "Tipps dazu finden Sie unter http://www.ftcommunity.de/fotografieren.", _
-                                 pp.AbsoluteMaximumWidthInPixel, _
-                                 pp.AbsoluteMaximumHeightInPixel, _
-                                 pp.AbsoluteMaximumKB, _
+                                 parameters.AbsoluteMaximumWidthInPixel, _
+                                 parameters.AbsoluteMaximumHeightInPixel, _
+                                 parameters.AbsoluteMaximumKB, _
                                  Environment.NewLine)
         End Get
     End Property

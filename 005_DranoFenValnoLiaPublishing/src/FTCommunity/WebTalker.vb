@@ -132,7 +132,7 @@ Class WebTalker
         postData = Encoding.ASCII.GetBytes(requestText)
 
         ' Set the content length in the request headers
-        request.ContentLength = CLng(postData.Length)
+        request.ContentLength = postData.Length
 
         ' Write the data into the request stream
         Using newStream As Stream = request.GetRequestStream()
@@ -198,7 +198,7 @@ Class WebTalker
 
     End Sub
 
-    Private Function ImageInfo(ByVal item As PublishingItem) As FtcImageInfo
+    Private Function FindImageInfo(ByVal item As PublishingItem) As FtcImageInfo
         For Each ii As FtcImageInfo In ftcInfo.Images
             If ii.Identifier = item.Image.Identifier Then
                 Return ii
@@ -209,7 +209,7 @@ Class WebTalker
     End Function
 
     Public Sub SaveImage(ByVal item As PublishingItem, ByVal data As System.IO.MemoryStream)
-        Dim request As FtpWebRequest = GetFtpRequest(ftcInfo.Identifier.ToString() & "/" & ImageInfo(item).PublishedFileName)
+        Dim request As FtpWebRequest = GetFtpRequest(ftcInfo.Identifier.ToString() & "/" & FindImageInfo(item).PublishedFileName)
         request.Method = WebRequestMethods.Ftp.UploadFile
 
         Dim stream As IO.Stream = request.GetRequestStream()
@@ -245,7 +245,7 @@ Class WebTalker
                 ' there was an exception
                 ' get rid of any generated image
                 Try
-                    RemoveFile(project.Identifier.ToString() & "/" & ImageInfo(item).PublishedFileName)
+                    RemoveFile(project.Identifier.ToString() & "/" & FindImageInfo(item).PublishedFileName)
                 Catch
                     ' ignore any errors
                 End Try

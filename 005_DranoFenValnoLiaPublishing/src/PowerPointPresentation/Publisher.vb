@@ -5,7 +5,7 @@ Namespace PowerPointPresentation
 
     Private myProject As ObjectModel.Project
     Private myParameters As New Parameters
-    Private myPublisher, myPresentation As Object
+    Private myPowerPoint, myPresentation As Object
 
     ''' <summary>
     ''' Only when RemoveDots is set, this drops a dot before each carriage return and all trailing
@@ -75,12 +75,12 @@ Namespace PowerPointPresentation
         Try
           ' Reuses a running PowerPoint. GetObject throws when none is running, so the error is
           ' ignored and a new instance is created below.
-          myPublisher = GetObject(Nothing, "PowerPoint.Application")
+          myPowerPoint = GetObject(Nothing, "PowerPoint.Application")
         Catch
         End Try
-        If myPublisher Is Nothing Then myPublisher = CreateObject("PowerPoint.Application", "")
-        myPublisher.Visible = True
-        myPresentation = myPublisher.Presentations.Add
+        If myPowerPoint Is Nothing Then myPowerPoint = CreateObject("PowerPoint.Application", "")
+        myPowerPoint.Visible = True
+        myPresentation = myPowerPoint.Presentations.Add
         With myPresentation.Slides.Add(1, 1)
           ' The title slide gets the project title in shape 1 and the project description in shape
           ' 2.
@@ -176,9 +176,9 @@ Namespace PowerPointPresentation
         If Runtime.InteropServices.Marshal.IsComObject(myPresentation) Then Runtime.InteropServices.Marshal.FinalReleaseComObject(myPresentation)
         myPresentation = Nothing
       End If
-      If myPublisher IsNot Nothing Then
-        If Runtime.InteropServices.Marshal.IsComObject(myPublisher) Then Runtime.InteropServices.Marshal.FinalReleaseComObject(myPublisher)
-        myPublisher = Nothing
+      If myPowerPoint IsNot Nothing Then
+        If Runtime.InteropServices.Marshal.IsComObject(myPowerPoint) Then Runtime.InteropServices.Marshal.FinalReleaseComObject(myPowerPoint)
+        myPowerPoint = Nothing
       End If
     End Sub
 
