@@ -85,4 +85,14 @@ Public Class PublishStepBase
         Return True
     End Function
 
+    ''' <summary>
+    ''' A folder to publish into: a non-blank name of valid path characters that exists or whose
+    ''' parent exists.
+    ''' </summary>
+    Protected Shared Function IsUsableTargetFolder(ByVal folderName As String) As Boolean
+        Return folderName.Trim().Length > 0 AndAlso _
+               folderName.IndexOfAny(IO.Path.GetInvalidPathChars()) < 0 AndAlso _
+               (IO.Directory.Exists(folderName) OrElse IO.Directory.Exists(IO.Path.GetDirectoryName(folderName)))
+    End Function
+
 End Class

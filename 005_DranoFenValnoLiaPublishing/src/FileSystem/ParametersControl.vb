@@ -4,12 +4,7 @@ Public Class ParametersControl
     Private myPublisher As Publisher
 
     Private Sub CheckGoForward()
-        ' Going forward needs a non-blank folder of valid path characters that exists or whose
-        ' parent exists.
-        CanGoForward = myPublisher.Parameters.TargetFolderName.Trim().Length > 0 AndAlso _
-                       myPublisher.Parameters.TargetFolderName.IndexOfAny(IO.Path.GetInvalidPathChars()) < 0 AndAlso _
-                       (IO.Directory.Exists(myPublisher.Parameters.TargetFolderName) OrElse _
-                        IO.Directory.Exists(IO.Path.GetDirectoryName(myPublisher.Parameters.TargetFolderName)))
+        CanGoForward = IsUsableTargetFolder(myPublisher.Parameters.TargetFolderName)
     End Sub
 
     Private Sub ParametersControl_PublishingStateChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Me.PublishingStateChanged

@@ -6,12 +6,8 @@ Public Class ParametersControl
     Inherits PublishStepBase
 
     Private Sub CheckGoForward()
-        ' Going forward needs a non-blank folder of valid path characters that exists or whose
-        ' parent exists, plus a valid images subfolder name.
-        CanGoForward = myPublisher.Parameters.TargetFolderName.Trim().Length > 0 AndAlso _
-                       myPublisher.Parameters.TargetFolderName.IndexOfAny(IO.Path.GetInvalidPathChars()) < 0 AndAlso _
-                       (IO.Directory.Exists(myPublisher.Parameters.TargetFolderName) OrElse _
-                        IO.Directory.Exists(IO.Path.GetDirectoryName(myPublisher.Parameters.TargetFolderName))) AndAlso _
+        ' Going forward needs a usable folder and a valid images subfolder name.
+        CanGoForward = IsUsableTargetFolder(myPublisher.Parameters.TargetFolderName) AndAlso _
                        Parameters.IsNameValid(CImagesSubfolderName.Text)
     End Sub
 
